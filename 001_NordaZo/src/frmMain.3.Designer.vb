@@ -1,0 +1,50 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ResetButtonsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UndoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SelectAllToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator12 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripDropDownButtonFilter As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents mnuFilter As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ClosedAuctionsToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AuctionsImWatchingToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AuctionsIveWonToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AuctionsIveLostToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AuctionsIWillLoseToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AuctionsIAmBiddingOnToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AuctionsIveBlacklistedToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StatisticsToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents AuctionStatisticsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator13 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tmrTrayIconClickDelay As System.Windows.Forms.Timer
+    Friend WithEvents mnuAuctions As System.Windows.Forms.ContextMenu
+    Friend WithEvents mnuAuctionsViewOneBay As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem9 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuAuctionsProperties As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuTrayUpdateAuction As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuAuctionsDelete As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem13 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuAuctionsContactSeller As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuAuctionsPostFeedback As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuAuctionsAddToBlacklist As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuAuctionsCancelBid As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuAuctionsBidLogic As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem14 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuAuctionsShowSellersSold As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuAuctionsShowBiddersBids As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem19 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuAuctionsStatus As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuAuctionsChangeTab As System.Windows.Forms.MenuItem
+    Friend WithEvents ToolStripSeparator14 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ShowAllAuctionsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HideAllAuctionsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ShowAllAuctionsToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HideAllAuctionsToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddAuctionNumberToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents CancelUpdatesTabsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents imgTrayIcons As System.Windows.Forms.ImageList
+    Friend WithEvents IveWonToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Repair_ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator15 As System.Windows.Forms.ToolStripSeparator
+End Class

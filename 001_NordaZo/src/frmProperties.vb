@@ -1,0 +1,4 @@
+Partial Public Class frmProperties
+    Inherits System.Windows.Forms.Form
+
+End Class

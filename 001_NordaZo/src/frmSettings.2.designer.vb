@@ -1,0 +1,55 @@
+Partial Class frmSettings
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents chkUseProxy As System.Windows.Forms.CheckBox
+    Friend WithEvents txtProxyPort As System.Windows.Forms.TextBox
+    Friend WithEvents txtProxyDomain As System.Windows.Forms.TextBox
+    Friend WithEvents txtProxyUsername As System.Windows.Forms.TextBox
+    Friend WithEvents txtProxyPassword As System.Windows.Forms.TextBox
+    Friend WithEvents txtProxyAddress As System.Windows.Forms.TextBox
+    Friend WithEvents lblProxyAddress As System.Windows.Forms.Label
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents lblDescriptionGeneral As System.Windows.Forms.Label
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents lstGeneral As System.Windows.Forms.CheckedListBox
+    Friend WithEvents TabPage12 As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBox18 As System.Windows.Forms.GroupBox
+    Friend WithEvents cmdTestAccount As System.Windows.Forms.Button
+    Friend WithEvents cmdAccountAdd As System.Windows.Forms.Button
+    Friend WithEvents cmdAccountRemove As System.Windows.Forms.Button
+    Friend WithEvents cmdAccountModify As System.Windows.Forms.Button
+    Friend WithEvents lsteBayAccounts As System.Windows.Forms.ListBox
+    Friend WithEvents GroupBox24 As System.Windows.Forms.GroupBox
+    Friend WithEvents lblDescriptioneBayAccounts As System.Windows.Forms.Label
+    Friend WithEvents TabPage13 As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBox25 As System.Windows.Forms.GroupBox
+    Friend WithEvents cboSoundsFilenames As System.Windows.Forms.ComboBox
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents cmdSoundsPlay As System.Windows.Forms.Button
+    Friend WithEvents cmdSoundsBrowse As System.Windows.Forms.Button
+    Friend WithEvents lstSoundsProgramEvents As System.Windows.Forms.ListView
+    Friend WithEvents cmdSoundsNew As System.Windows.Forms.Button
+    Friend WithEvents cmdSoundsDelete As System.Windows.Forms.Button
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents cboSoundsScheme As System.Windows.Forms.ComboBox
+    Friend WithEvents GroupBox26 As System.Windows.Forms.GroupBox
+    Friend WithEvents lblDescriptionSounds As System.Windows.Forms.Label
+    Friend WithEvents TabPage9 As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBox19 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox27 As System.Windows.Forms.GroupBox
+    Friend WithEvents chkUseRandomFeedbackComments As System.Windows.Forms.CheckBox
+    Friend WithEvents cmdCommentAdd As System.Windows.Forms.Button
+    Friend WithEvents cmdCommentRemove As System.Windows.Forms.Button
+    Friend WithEvents cmdCommentModify As System.Windows.Forms.Button
+    Friend WithEvents Pane As System.Windows.Forms.TabControl
+    Friend WithEvents lblDescriptionFeedback As System.Windows.Forms.Label
+    Friend WithEvents lblDescriptionRemoteAccess As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents txtDefaultBidSecondsLeft As System.Windows.Forms.TextBox
+    Friend WithEvents cmdConnected As System.Windows.Forms.Button
+    Friend WithEvents cmdDial As System.Windows.Forms.Button
+    Friend WithEvents cmdDisconnect As System.Windows.Forms.Button
+    Friend WithEvents cmdColumnsMoveUp As System.Windows.Forms.Button
+End Class

@@ -1,0 +1,6 @@
+Imports Skybound.VisualStyles
+
+Partial Public Class frmSettings
+    Inherits System.Windows.Forms.Form
+
+End Class
