@@ -99,7 +99,7 @@ Module Utilities
                 dResult.Display("NordaZo has found that a new version, v" & servercurrentversion & ", has become available " & sTimeAgo & ".  Would you like to goto the web page for more details?", cMessageBox.Buttons.YesNo, "New Update Found", 0)
                 ' Pumps messages until the box reports a nonzero result.
                 Do
-                    DoEvents()
+                    Application.DoEvents()
                 Loop Until dResult.Results <> 0
                 If dResult.Results = MsgBoxResult.Yes Then
                     RunProgram("http://www.galvaza.example/nordazo/downloads.htm")

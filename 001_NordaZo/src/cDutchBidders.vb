@@ -3,7 +3,7 @@ Public Class cDutchBidders
 
     Private oDS As DataSet
     Private oDT As DataTable
-    Private auction As cAuction
+    Private auction As structAuction
     Private tForce As Integer
     Private tmr As Timer
     ''' <summary>

@@ -44,7 +44,7 @@ Public Class cLog
     ''' Pumps messages until no other log operation holds blnBusy, then adds or edits a row. Returns
     ''' the row index to pass back as ListIndex for later edits.
     ''' </summary>
-    Function StatusLog(ByVal text As String, ByVal MyColor As Integer, Optional ByVal ListIndex As Integer = -1) As Integer
+    Function StatusLog(ByVal text As String, Optional ByVal MyColor As Integer = colorNormal, Optional ByVal ListIndex As Integer = -1) As Integer
         Do
             System.Windows.Forms.Application.DoEvents()
         Loop While (blnBusy)
@@ -311,3 +311,23 @@ Public Class cLog
         End If
     End Sub
 End Class
+
+''' <summary>
+''' Names the callers give the colour codes StatusLog takes.
+''' </summary>
+Public Class LogItem
+    Public Enum LogStatus As Integer
+        NormalPending = cLog.colorNormal
+        Failed = cLog.colorWarning
+        NormalOutdent = cLog.colorNormal
+    End Enum
+End Class
+
+Public Enum LogType As Integer
+    GeneralItem = cLog.colorNormal
+    WarningItem = cLog.colorWarning
+End Enum
+
+Public Enum StatusLevel As Integer
+    Headline = cLog.colorHeader
+End Enum

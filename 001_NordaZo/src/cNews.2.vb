@@ -1,7 +1,7 @@
 Option Strict On
 Option Explicit On
 
-Public Class cNews
+Partial Public Class cNews
     ''' <summary>
     ''' Window class style for a drop shadow; it is read only when the handle is created, so it must
     ''' be set here.

@@ -1,5 +1,5 @@
 Imports System.Windows.Forms
-Public Class cNews
+Partial Public Class cNews
     Inherits System.Windows.Forms.Form
 
     ''' <summary>

@@ -13,7 +13,6 @@ Partial Public Class frmMain
     Private LastUpdateRecord As Integer = -1
 #Region " Windows Form Designer generated code "
 
-    Const CS_DROPSHADOW As Int32 = &H20000
     ''' <summary>
     ''' Windows reads CreateParams only when the window handle is created. A changed class style
     ''' takes effect only after the handle is recreated.

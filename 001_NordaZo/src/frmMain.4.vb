@@ -354,7 +354,11 @@ Partial Public Class frmMain
             StartWebServer()
         End If
 
-        CoInitialize(0)
+        Try
+            CoInitialize(0)
+        Catch ex As DllNotFoundException
+            ' No OLE32 outside Windows: the UI thread keeps the apartment the runtime gave it.
+        End Try
 
         If IsConnected() = True Then
             SyncClocks()

@@ -13,8 +13,6 @@ Partial Public Class frmMain
 
     Private Sub tmrAuctionGrabber_Tick(sender As System.Object, e As System.EventArgs) Handles tmrAuctionGrabber.Tick
         Dim dataObject As IDataObject
-        Dim temp As Integer
-        Dim slashPos As Integer
         Dim auction As Ebay.structAuction
 
         ' The timer is left running here, so the clipboard is checked again on the next tick once
@@ -71,75 +69,7 @@ Partial Public Class frmMain
                     Dim id As String = ""
 
                     If Mid(itemNumber.ToLower.Trim, 1, 7) = "http://" Or Mid(itemNumber.ToLower.Trim, 1, 8) = "https://" Then
-                        'It is a URL
-                        If InStr(1, itemNumber.ToLower, "cgi.ebay.") > 0 Then
-                            temp = InStr(1, itemNumber, "item=")
-                            If temp > 0 Then
-                                Dim temp2 As Integer = InStr(temp, itemNumber, "&")
-                                If temp2 > 0 Then
-                                    ' temp points at the "i" of "item=", so +5 skips that key. The
-                                    ' id runs to the next "&" or to the end of the text.
-                                    id = Mid(itemNumber, temp + 5, temp2 - temp - 5)
-                                Else
-                                    id = Mid(itemNumber, temp + 5)
-                                End If
-                            Else
-                                temp = InStr(1, itemNumber, "itemZ")
-                                If temp > 0 Then
-                                    Dim temp2 As Integer = InStr(temp, itemNumber, "QQ")
-                                    If temp2 > 0 Then
-                                        ' "itemZ" is also 5 characters. The id ends at the
-                                        ' following "QQ" and is left empty if there is none.
-                                        id = Mid(itemNumber, temp + 5, temp2 - temp - 5)
-                                    End If
-                                Else
-                                    'http://cgi.ebay.com?cmd=ViewItem&category=20110&name=American-Eagle-Gold-1-Oz-Bullion&item=200136575137
-                                    temp = InStr(1, itemNumber, "?cmd=ViewItem&")
-                                    If temp > 0 Then
-                                        Dim temp2 As Integer = InStrRev(itemNumber, "/", temp)
-                                        If temp2 > 0 Then
-                                            ' The id is the path segment just before
-                                            ' "?cmd=ViewItem&", between it and the preceding "/".
-                                            id = Mid(itemNumber, temp2 + 1, temp - temp2 - 1)
-                                        End If
-                                    End If
-                                End If
-                            End If
-                        End If
-                        ' This block runs even when the cgi block above already set id, and it can
-                        ' overwrite that value.
-                        If InStr(1, itemNumber.ToLower, "/itm/") > 0 Or InStr(1, itemNumber.ToLower, "/ebaymotors/") > 0 Then
-                            temp = InStr(1, itemNumber, "?&_trksid=")
-                            If temp = 0 Then temp = InStr(1, itemNumber, "?_trksid=")
-                            If temp = 0 Then temp = InStr(1, itemNumber, "?pt=")
-                            ' An ebay link with no known query marker uses the full length, so the
-                            ' last path segment becomes the id.
-                            If temp = 0 AndAlso itemNumber.ToLower.Contains("ebay") Then temp = Len(itemNumber)
-                            If temp > 0 Then
-                                slashPos = InStrRev(itemNumber, "/", temp)
-                                If slashPos > 0 Then
-                                    ' The length temp - slashPos includes the character at temp,
-                                    ' usually the "?", so the next lines cut at "?". For
-                                    ' ".../itm/123?_trksid=x" this gives "123?" and then "123".
-                                    ' When temp is the full length, the whole last path segment is
-                                    ' kept.
-                                    id = Mid(itemNumber, slashPos + 1, temp - slashPos)
-                                    slashPos = InStr(id, "?")
-                                    If slashPos > 0 Then
-                                        id = Mid(id, 1, slashPos - 1)
-                                    End If
-                                End If
-                            Else
-                                temp = InStrRev(1, itemNumber, "hash=item")
-                                If temp > 0 Then
-                                    Dim temp3 As Integer = InStr(temp, itemNumber, ":")
-                                    If slashPos > 0 Then
-                                        id = Mid(itemNumber, temp + 9, temp3 - temp - 9)
-                                        id = CDec("&h" & itemNumber)
-                                    End If
-                                End If
-                            End If
-                        End If
+                        id = AuctionNumberFromURL(itemNumber)
                         If id <> "" Then
                             'Don't try to import the same URL more than once in a row
                             If id = LastAuctionGrabberItemNumber Then
@@ -175,6 +105,88 @@ Partial Public Class frmMain
         End Try
 
     End Sub
+
+    ''' <summary>
+    ''' The eBay item number named in an item URL, or "" when none is found. The auction grabber
+    ''' and a drop on the list read URLs through it.
+    ''' </summary>
+    Private Function AuctionNumberFromURL(ByVal itemNumber As String) As String
+        Dim temp As Integer
+        Dim slashPos As Integer
+        Dim id As String = ""
+
+        If InStr(1, itemNumber.ToLower, "cgi.ebay.") > 0 Then
+            temp = InStr(1, itemNumber, "item=")
+            If temp > 0 Then
+                Dim temp2 As Integer = InStr(temp, itemNumber, "&")
+                If temp2 > 0 Then
+                    ' temp points at the "i" of "item=", so +5 skips that key. The
+                    ' id runs to the next "&" or to the end of the text.
+                    id = Mid(itemNumber, temp + 5, temp2 - temp - 5)
+                Else
+                    id = Mid(itemNumber, temp + 5)
+                End If
+            Else
+                temp = InStr(1, itemNumber, "itemZ")
+                If temp > 0 Then
+                    Dim temp2 As Integer = InStr(temp, itemNumber, "QQ")
+                    If temp2 > 0 Then
+                        ' "itemZ" is also 5 characters. The id ends at the
+                        ' following "QQ" and is left empty if there is none.
+                        id = Mid(itemNumber, temp + 5, temp2 - temp - 5)
+                    End If
+                Else
+                    'http://cgi.ebay.com?cmd=ViewItem&category=20110&name=American-Eagle-Gold-1-Oz-Bullion&item=200136575137
+                    temp = InStr(1, itemNumber, "?cmd=ViewItem&")
+                    If temp > 0 Then
+                        Dim temp2 As Integer = InStrRev(itemNumber, "/", temp)
+                        If temp2 > 0 Then
+                            ' The id is the path segment just before
+                            ' "?cmd=ViewItem&", between it and the preceding "/".
+                            id = Mid(itemNumber, temp2 + 1, temp - temp2 - 1)
+                        End If
+                    End If
+                End If
+            End If
+        End If
+        ' This block runs even when the cgi block above already set id, and it can
+        ' overwrite that value.
+        If InStr(1, itemNumber.ToLower, "/itm/") > 0 Or InStr(1, itemNumber.ToLower, "/ebaymotors/") > 0 Then
+            temp = InStr(1, itemNumber, "?&_trksid=")
+            If temp = 0 Then temp = InStr(1, itemNumber, "?_trksid=")
+            If temp = 0 Then temp = InStr(1, itemNumber, "?pt=")
+            ' An ebay link with no known query marker uses the full length, so the
+            ' last path segment becomes the id.
+            If temp = 0 AndAlso itemNumber.ToLower.Contains("ebay") Then temp = Len(itemNumber)
+            If temp > 0 Then
+                slashPos = InStrRev(itemNumber, "/", temp)
+                If slashPos > 0 Then
+                    ' The length temp - slashPos includes the character at temp,
+                    ' usually the "?", so the next lines cut at "?". For
+                    ' ".../itm/123?_trksid=x" this gives "123?" and then "123".
+                    ' When temp is the full length, the whole last path segment is
+                    ' kept.
+                    id = Mid(itemNumber, slashPos + 1, temp - slashPos)
+                    slashPos = InStr(id, "?")
+                    If slashPos > 0 Then
+                        id = Mid(id, 1, slashPos - 1)
+                    End If
+                End If
+            Else
+                ' "...hash=item1c0a2b3c4d:..." carries the item number in hex between
+                ' "hash=item" and the next ":".
+                temp = InStrRev(itemNumber, "hash=item")
+                If temp > 0 Then
+                    Dim temp3 As Integer = InStr(temp, itemNumber, ":")
+                    If temp3 > 0 Then
+                        id = Mid(itemNumber, temp + 9, temp3 - temp - 9)
+                        id = CDec("&h" & id)
+                    End If
+                End If
+            End If
+        End If
+        Return id
+    End Function
 
     ''' <summary>
     ''' An empty DataObject replaces whatever is on the clipboard. Errors are swallowed because this

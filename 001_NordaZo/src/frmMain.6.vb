@@ -424,7 +424,7 @@ Partial Public Class frmMain
         ExportAuctions("")
     End Sub
 
-    Private Sub ExitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click
+    Private Sub ExitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click, ExitToolStripMenuItem1.Click
         ' ClosingProgram is set before Close so the closing logic sees that this is a real exit.
         ClosingProgram = True
 
@@ -437,7 +437,7 @@ Partial Public Class frmMain
         Search.Show()
     End Sub
 
-    Private Sub AddAnAuctionToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddAnAuctionToolStripMenuItem.Click
+    Private Sub AddAnAuctionToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddAnAuctionToolStripMenuItem.Click, AddAnAuctionToolStripMenuItem1.Click
         Dim Auction As Ebay.structAuction
 
         If BusyFlag = True Then
@@ -616,6 +616,14 @@ Partial Public Class frmMain
 
     Private Sub ImSellingToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImSellingToolStripMenuItem.Click
         AddAllAuctions("Selling")
+    End Sub
+
+    Private Sub IveWonToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IveWonToolStripMenuItem.Click
+        AddAllAuctions("Won")
+    End Sub
+
+    Private Sub IveSoldToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IveSoldToolStripMenuItem.Click
+        AddAllAuctions("Sold")
     End Sub
 
     Private Sub FromSellerToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FromSellerToolStripMenuItem.Click

@@ -5,7 +5,7 @@ Partial Public Class frmProperties
         ' -1 means no record was found, and then no control is given focus here.
         If SeekRecord("Auctions", "ItemNumber", ItemNumber) <> -1 Then
             ' The bid box is only focused for items the user is not selling.
-            If Not IsMyAccount(CStr(NordaZoDataset.Tables("Auctions").Rows(0).Item("Seller"))) Then
+            If Not IsMyAccount(CStr(NordaZoDataset.Tables("Auctions").Rows(SeekRecord("Auctions", "ItemNumber", ItemNumber)).Item("Seller"))) Then
                 If AuctionClosed = False Then
                     ' Select My Bid box so user can start typing
                     If NordaZoDataset.Tables("Settings").Rows(0).Item("AutosetSnipe") = True Then txtMyBidAmount.Focus()

@@ -57,7 +57,7 @@ Partial Public Class frmSettings
             Dim LocalKey As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", False)
             ' Only the presence of the named value counts, not its contents. The name has to match
             ' the registry entry exactly.
-            If LocalKey.GetValue("Merlin NordaZo") Is Nothing Then
+            If LocalKey.GetValue("Dravora NordaZo") Is Nothing Then
                 lstGeneral.SetItemChecked(2, False)
                 RunOnStartup = False
             Else

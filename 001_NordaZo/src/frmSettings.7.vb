@@ -477,7 +477,7 @@ Partial Public Class frmSettings
     Private Sub chkAsianSupport_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkAsianSupport.MouseEnter
         lblDescriptionAdvanced.Text = "If you are using Asian or Polish regional settings in the Windows control panel, for countries like Korea and China, you need this option so NordaZo can correctly calcuate auction times.  Also try this option if you are outside the US and the time left column is incorrect."
     End Sub
-    Private Sub chkAdultLogin_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chkAdultLogin_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkAdultLogin.MouseEnter
         lblDescriptioneBayAccounts.Text = "To access the mature audiences section on eBay, which contains auctions intended for adults only, you must have verified your account as an adult with eBay.  This option will allow verified accounts to add items from these areas into NordaZo."
     End Sub
 
@@ -510,7 +510,7 @@ Partial Public Class frmSettings
         If e.KeyCode = Keys.Insert Then cmdAddTab_Click(sender, e)
         If e.KeyCode = Keys.Delete Then cmdRemoveTab_Click(sender, e)
     End Sub
-    Private Sub lstComments_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub lstComments_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles lstComments.KeyUp
         If e.KeyCode = Keys.Insert Then cmdCommentAdd_Click(sender, e)
         If e.KeyCode = Keys.Delete Then cmdCommentRemove_Click(sender, e)
     End Sub
@@ -521,7 +521,7 @@ Partial Public Class frmSettings
     Private Sub chkShowPropertiesAuctionGrabber_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkShowPropertiesAuctionGrabber.MouseEnter
         lblDescriptionDefaults.Text = "This determines if the auction properties window will open automatically after adding an auction using AuctionGrabber."
     End Sub
-    Private Sub chkUseOldEmailMethod_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chkUseOldEmailMethod_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkUseOldEmailMethod.MouseEnter
         lblDescriptionEmail.Text = "If you are unable to send messages, try using this alternative email method.  Also try removing any login and password, some servers will generate errors when they are sent but not required."
     End Sub
     Private Sub cboCellularProvider_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboCellularProvider.MouseEnter

@@ -22,8 +22,6 @@ Partial Public Class frmSettings
     ''' <summary>Used to store the inital XML settings file, so we can undo the changes if we ever hit cancel</summary>
     Private OriginalDataset As Data.DataSet
 
-    ''' <remarks>This causes a drop shadow to be displayed under the window</remarks>
-    Const CS_DROPSHADOW As Integer = &H20000
 
     ''' <remarks>In its initial incarntation, I only suppored showing the tooltip at the cursor. Then I decided to try to make it relative to the required feedback combo box</remarks>
     Private AuctionsTooltipX As Integer

@@ -290,7 +290,7 @@ Module modInternet
 
             If HTML = "ERROR" Then
                 HTML = ""
-                If InStr(1, fMain.lstLog.Items(fMain.lstLog.Items.Count - 1).Text, "Unable to communicate with eBay.") = 0 Then
+                If InStr(1, fMain.lstLog.Items(fMain.lstLog.Items.Count - 1).SubItems(1).Text, "Unable to communicate with eBay.") = 0 Then
                     Log.StatusLog("Unable to communicate with eBay.", 3, -1)
                 End If
             End If
@@ -326,7 +326,7 @@ Module modInternet
 
     Private Sub ProxySettings_Classic()
         If NordaZoDataset.Tables("Settings").Rows(0).Item("UseProxyServer") = True Then
-            wr.RequestObj.Proxy = New WebProxy(NordaZoDataset.Tables("Settings").Rows(0).Item("ProxyAddress"), NordaZoDataset.Tables("Settings").Rows(0).Item("ProxyPort"))
+            wr.RequestObj.Proxy = New WebProxy(CStr(NordaZoDataset.Tables("Settings").Rows(0).Item("ProxyAddress")), CInt(Val(NordaZoDataset.Tables("Settings").Rows(0).Item("ProxyPort"))))
         End If
     End Sub
 

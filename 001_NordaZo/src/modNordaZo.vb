@@ -2027,4 +2027,24 @@ Module modNordaZo
 
     End Sub
 
+    ''' <summary>
+    ''' Deletes the .mht files in the Auctions folder that hold no web archive, then saves the
+    ''' archive again for each item in the Auctions table that has none. Adult items keep their
+    ''' .htm page instead.
+    ''' </summary>
+    Sub RepairArchives()
+
+        Dim tFile As String
+
+        For Each tFile In Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory & "Auctions", "*.mht")
+            If InStr(1, File.ReadAllText(tFile), "multipart/related", CompareMethod.Text) = 0 Then File.Delete(tFile)
+        Next
+
+        For Each tRow As DataRow In NordaZoDataset.Tables("Auctions").Rows
+            tFile = AppDomain.CurrentDomain.BaseDirectory & "Auctions\" & tRow("ItemNumber") & ".mht"
+            If tRow("Adult") = False And File.Exists(tFile) = False Then CreateOfflineHTML(tRow("ItemNumber"))
+        Next
+
+    End Sub
+
 End Module

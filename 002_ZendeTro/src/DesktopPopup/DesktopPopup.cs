@@ -59,6 +59,41 @@ namespace ZendeTro.DesktopPopup
 		private EventHandler customButton2Click;
 
 		#endregion
+		#region Ctors
+
+		/// <summary>
+		/// Sets the defaults named by the DefaultValue attributes and the Reset methods; the
+		/// custom colours, size and topmost flag start as the popup window's own.
+		/// </summary>
+		public DesktopPopup()
+		{
+			this.animate = true;
+			this.delay = 8;
+			this.canBeMoved = true;
+			this.closeButtonToolTip = "Close";
+			this.menuButtonToolTip = "Show menu";
+			this.colorScheme = ColorScheme.Blue;
+			this.position = Position.Tray;
+			this.text = "";
+			this.textAlign = ContentAlignment.MiddleCenter;
+			this.textBehavior = TextBehavior.MouseOverUnderline;
+			this.toolTips = true;
+			this.topMost = true;
+			this.menuCommandCollection = new MenuItemCollection();
+			this.ResetCustomButton1Options();
+			this.ResetCustomButton2Options();
+			this.ResetFont();
+			this.ResetForeColor();
+			this.ResetHighlightColor();
+			this.ResetSelectColor();
+			this.ResetOpacity();
+			this.borderColor = Color.FromArgb(0, 0, 128);
+			this.backgroundGradientColors = new GradientColors(Color.FromArgb(214, 231, 252), Color.FromArgb(168, 198, 238));
+			this.sizeGripGradientColors = new GradientColors(Color.FromArgb(89, 135, 214), Color.FromArgb(14, 66, 156));
+			this.size = new Size(340, 76);
+		}
+
+		#endregion
 		#region Public Events
 
 		/// <summary>
@@ -521,6 +556,11 @@ namespace ZendeTro.DesktopPopup
 					{
 						popup.Location = new Point(SystemInformation.WorkingArea.Width/2 - this.size.Width/2, SystemInformation.WorkingArea.Height/2 - this.size.Height/2);
 					}
+					break;
+				// Bottom right of the working area, pulled in by the shadow as for the tray.
+				case (ZendeTro.DesktopPopup.Position.BottomRight):
+					int shadowSpacer = (this.shadow) ? 5 : 0;
+					popup.Location = new Point(SystemInformation.WorkingArea.Right - this.size.Width - shadowSpacer, SystemInformation.WorkingArea.Bottom - this.size.Height - shadowSpacer);
 					break;
 				// The Manual location is used exactly as given, with no check against the screen
 				// bounds.

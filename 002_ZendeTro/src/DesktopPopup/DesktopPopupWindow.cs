@@ -110,6 +110,12 @@ namespace ZendeTro.DesktopPopup
 			}
 		}
 
+		// win32.ShowWindow shows the popup; this keeps it from taking the focus.
+		protected override bool ShowWithoutActivation
+		{
+			get { return true; }
+		}
+
 		public DesktopPopupWindowShadow DesktopPopupWindowShadow
 		{
 			get  { return desktopPopupWindowShadow; }
@@ -166,6 +172,20 @@ namespace ZendeTro.DesktopPopup
 				{
 					customButton2.Left-=20;
 				}
+			}
+
+			// Mono's LinkLabel draws its text only when TextAlign is TopLeft: there the label is
+			// fitted to its text and placed by the alignment instead.
+
+			if(Type.GetType("Mono.Runtime")!=null && TextLink.TextAlign!=ContentAlignment.TopLeft) 
+			{
+				Size textSize=TextRenderer.MeasureText(TextLink.Text,TextLink.Font,TextLink.Size,TextFormatFlags.WordBreak);
+				textSize.Height=Math.Min(textSize.Height,TextLink.Height);
+				int align=(int)TextLink.TextAlign;
+				int x=TextLink.Left+((align&0x222)!=0 ? (TextLink.Width-textSize.Width)/2 : (align&0x444)!=0 ? TextLink.Width-textSize.Width : 0);
+				int y=TextLink.Top+((align&0x070)!=0 ? (TextLink.Height-textSize.Height)/2 : (align&0x700)!=0 ? TextLink.Height-textSize.Height : 0);
+				TextLink.Bounds=new Rectangle(x,y,textSize.Width,textSize.Height);
+				TextLink.TextAlign=ContentAlignment.TopLeft;
 			}
 
 			closeButton.HighlightColor=highlightColor;

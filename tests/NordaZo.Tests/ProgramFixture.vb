@@ -1,0 +1,97 @@
+Imports System.Threading
+
+''' <summary>
+''' Starts NordaZo once for every test class marked &lt;Collection("Program")&gt;, the way HandleStartup
+''' starts it: Globals.fMain runs with Application.Run on its own STA thread, over a fresh data file
+''' in the test folder (the program's base directory). While it starts, the fixture answers what a
+''' user answers: Evaluate on the trial dialog once it comes on, OK on a message box, and it closes
+''' the Options dialog a first start opens. Nothing else is answered for the tests.
+''' </summary>
+Public Class ProgramFixture
+    Implements IDisposable
+
+    Public Shared ReadOnly Folder As String = AppDomain.CurrentDomain.BaseDirectory
+
+    Private ReadOnly started As New ManualResetEvent(False)
+    Private startError As Exception
+    Private evaluated As Boolean
+
+    Public Sub New()
+        For Each name As String In {"NordaZo.xml", "running.tmp", "Log.txt"}
+            If File.Exists(Folder & name) Then File.Delete(Folder & name)
+        Next
+        Dim ui As New Thread(AddressOf UiMain)
+        ui.SetApartmentState(ApartmentState.STA)
+        ui.IsBackground = True
+        ui.Start()
+        If Not started.WaitOne(TimeSpan.FromMinutes(3)) Then Throw New TimeoutException("NordaZo did not finish starting (trial Evaluate pressed: " & evaluated & ")")
+        If startError IsNot Nothing Then Throw New Exception("NordaZo failed to start", startError)
+    End Sub
+
+    Private Sub UiMain()
+        AddHandler Application.ThreadException, Sub(s, e)
+                                                    If startError Is Nothing Then startError = e.Exception
+                                                    started.Set()
+                                                End Sub
+        Try
+            Dim main As frmMain = Globals.fMain
+            Dim answer As New System.Windows.Forms.Timer With {.Interval = 250}
+            AddHandler answer.Tick, Sub()
+                                        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                            If TypeOf f Is frmTrial Then
+                                                If DirectCast(f, frmTrial).cmdEvaluate.Enabled Then
+                                                    evaluated = True
+                                                    DirectCast(f, frmTrial).cmdEvaluate.PerformClick()
+                                                End If
+                                            ElseIf TypeOf f Is frmSettings OrElse f.GetType.Name = "MessageBoxForm" Then
+                                                If f.Visible Then f.Close()
+                                            End If
+                                        Next
+                                        If evaluated AndAlso Not Globals.Loading AndAlso main.Visible Then
+                                            answer.Stop()
+                                            started.Set()
+                                        End If
+                                    End Sub
+            answer.Start()
+            Application.Run(main)
+        Catch ex As Exception
+            startError = ex
+            started.Set()
+        End Try
+    End Sub
+
+    ''' <summary>Runs work on the program's UI thread and waits for it.</summary>
+    Public Sub Run(ByVal work As Action)
+        Globals.fMain.Invoke(work)
+    End Sub
+
+    Public Function Run(Of T)(ByVal work As Func(Of T)) As T
+        Return DirectCast(Globals.fMain.Invoke(work), T)
+    End Function
+
+    ''' <summary>Starts work on the UI thread without waiting, for work that opens a modal dialog.</summary>
+    Public Sub Post(ByVal work As Action)
+        Globals.fMain.BeginInvoke(work)
+    End Sub
+
+    ''' <summary>Waits until an open form of type TForm shows, and returns it.</summary>
+    Public Function WaitForForm(Of TForm As Form)(Optional ByVal seconds As Integer = 20) As TForm
+        Dim found As TForm = Nothing
+        Dim limit As Date = Now.AddSeconds(seconds)
+        Do
+            found = Run(Function() Application.OpenForms.OfType(Of TForm).FirstOrDefault(Function(f) f.Visible))
+            If found IsNot Nothing Then Return found
+            Thread.Sleep(100)
+        Loop Until Now > limit
+        Throw New TimeoutException(GetType(TForm).Name & " did not show")
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+    End Sub
+
+End Class
+
+<CollectionDefinition("Program")>
+Public Class ProgramCollection
+    Implements ICollectionFixture(Of ProgramFixture)
+End Class
