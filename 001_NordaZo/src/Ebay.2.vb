@@ -314,6 +314,7 @@ modPrepareBid_Exit:
                 End If
 
                 StatusItemIndex = Log.StatusLog("Submitting bid for auction #" & ItemNumber & "... ", 1, -1)
+                NordaZoDataset.Tables("Auctions").Rows(AuctionIndex)("BidOnItem2") = True
 
                 ' Now submit it
                 ReturnBuffer = modInternet.OpenURL("https://offer." & Domain & "/ws/eBayISAPI.dll?MfcISAPICommand=MakeBid&item=" & ItemNumber & "&maxbid=" & TempBidAmount & "&quant=" & TempBidQuantity & "&user=" & TempAccountName & "&pass=" & TempAccountPassword & "&mode=1&uiid=" & TempUiid & "&srt=" & TempSrt & "&fb=2&key=" & TempKey & "&stok=" & TempStok, TempAccountName)

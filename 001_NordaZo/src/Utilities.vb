@@ -212,14 +212,15 @@ Module Utilities
             If Globals.BusyFlag Then Exit Sub '(if busy then don't check right now)
             SetBusy(True)
             srvData = modInternet.OpenURL("http://www.galvaza.example/nordazo/news.txt", "")
-            If srvData = "" Or srvData = "none" Then Exit Sub
+            If srvData = "" Or srvData = "none" Then SetBusy(False) : Exit Sub
 
             thesenews = Split(srvData, vbLf)
 
             fNews.txtNews.Clear()
             Do
                 posttext = ""
-                postdate = Format(thesenews(i), "MMM-dd-yy h:mm tt")
+                ' Mono's Format hands back the pattern itself for a String, so the line is read as a date directly.
+                postdate = CDate(thesenews(i))
                 i = i + 1
                 If i = UBound(thesenews) Then Exit Sub
                 posttitle = thesenews(i)

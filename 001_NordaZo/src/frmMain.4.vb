@@ -336,7 +336,7 @@ Partial Public Class frmMain
         Dim aryFiles() As String = Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory & "Auctions", "*.mht")
         For Each strFile As String In aryFiles
             Part2 = strFile
-            Dim pos As Integer = InStrRev(Part2, "\")
+            Dim pos As Integer = InStrRev(Part2, Path.DirectorySeparatorChar)
             If (pos > 0) Then
                 Dim fileName As String = Trim(Mid(Part2, pos + 1))
                 fileName = Mid(fileName, 1, Len(fileName) - 4)
@@ -443,6 +443,7 @@ Partial Public Class frmMain
         End If
 
         If NordaZoDataset.Tables("Settings").Rows(0).Item("CheckForNews") = True Then
+            CheckForNews()
         End If
         If UpdateIntervalCheck = True Then tmrCheckAuctions.Enabled = True
 

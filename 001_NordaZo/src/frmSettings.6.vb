@@ -324,7 +324,7 @@ Partial Public Class frmSettings
     Dim bFoundOne As Boolean = False
 
     For Each strScheme In Directory.GetDirectories(AppDomain.CurrentDomain.BaseDirectory & "Sounds")
-      i = InStrRev(strScheme, "\")
+      i = InStrRev(strScheme, Path.DirectorySeparatorChar)
       If i > 0 Then
         cboSoundsScheme.Items.Add(Mid(strScheme, i + 1))
       End If
@@ -500,7 +500,7 @@ Partial Public Class frmSettings
     Dim i As Integer
     Dim strFilename As String
 
-    i = InStrRev(OpenFile.FileName, "\")
+    i = InStrRev(OpenFile.FileName, Path.DirectorySeparatorChar)
     If i > 0 Then
       strFilename = Mid(OpenFile.FileName, i + 1)
     End If
@@ -566,7 +566,7 @@ Partial Public Class frmSettings
     Dim i As Integer
 
     For Each strFilename In Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory & "Sounds\" & cboSoundsScheme.SelectedItem, "*.wav")
-      i = InStrRev(strFilename, "\")
+      i = InStrRev(strFilename, Path.DirectorySeparatorChar)
       If i > 0 Then
         strFilename = Mid(strFilename, i + 1)
       End If

@@ -2007,7 +2007,7 @@ Module modNordaZo
 
             tItemNumber = tFile
 
-            tIndex = InStrRev(tItemNumber, "\")
+            tIndex = InStrRev(tItemNumber, Path.DirectorySeparatorChar)
             If tIndex > 0 Then
                 tItemNumber = Mid(tItemNumber, tIndex + 1)
             End If

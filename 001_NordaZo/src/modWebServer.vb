@@ -389,6 +389,7 @@ CleanUp:
                     NordaZoDataset.Tables("Auctions").Rows(RowNumber).Item("BidOnItem") = False
                 End If
                 ItemNumber = GetParameter(sLine, "itemnumber")
+                GUI.LoadGrid()
                 CreateMainPage()
                 ProcessWebRequest = "main.html"
                 

@@ -31,7 +31,7 @@ public class Builder
         Match title = Regex.Match(html, "<title>(.*?)</title>", RegexOptions.IgnoreCase | RegexOptions.Singleline);
         sb.Append("From: <Saved by Builder>\r\n");
         sb.Append("Subject: " + Regex.Replace(title.Groups[1].Value, "\\s+", " ").Trim() + "\r\n");
-        sb.Append("Date: " + DateTime.Now.ToString("R") + "\r\n");
+        sb.Append("Date: " + DateTime.UtcNow.ToString("R") + "\r\n");
         sb.Append("MIME-Version: 1.0\r\n");
         sb.Append("Content-Type: multipart/related;\r\n\ttype=\"text/html\";\r\n\tboundary=\"" + boundary + "\"\r\n\r\n");
         sb.Append("This is a multi-part message in MIME format.\r\n");

@@ -408,7 +408,7 @@ Module EbayStandIn
                   ",""totalQty"":" & it.Quantity & ",""remQty"":" & (it.Quantity - it.Buyers.Count) & ",")
         If it.Start > 0 Then sb.Append("""bidPrice"":""" & US(If(s.Count > 0, s.Price, it.Start)) & """,")
         If it.Start > 0 AndAlso Not ended Then sb.Append("""minToBidPrice"":""" & US(MinBid(it, s)) & """,")
-        If BinOpen(it) Then sb.Append("""binPrice"":""" & US(it.Bin) & """,")
+        If BinOpen(it) OrElse it.Buyers.Count > 0 Then sb.Append("""binPrice"":""" & US(it.Bin) & """,")
         sb.Append("""site"":""ebay""};</script>")
         Dim count = s.Count + it.Buyers.Count
         sb.Append("<div><a href=""http://offer.ebay.com/ws/eBayISAPI.dll?ViewBids&amp;item=" & it.Number & """><span id=""vi-bidc"">" &

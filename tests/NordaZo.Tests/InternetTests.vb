@@ -130,4 +130,21 @@ Public Class InternetTests
         Assert.Contains(Convert.ToBase64String(Encoding.ASCII.GetBytes("<html>repaired</html>")), File.ReadAllText(tFile))
     End Sub
 
+    <Fact>
+    Public Sub StartCleanupKeepsListedItemsFiles()
+        Dim tFolder As String = ProgramFixture.Folder & "Auctions\"
+        Dim tRow As DataRow = NordaZoDataset.Tables("Auctions").NewRow()
+        tRow("ItemNumber") = "7003"
+        NordaZoDataset.Tables("Auctions").Rows.Add(tRow)
+        File.WriteAllText(tFolder & "7003.jpg", "x") : File.WriteAllText(tFolder & "7004.jpg", "x")
+        Try
+            DeleteOldAuctions()
+        Finally
+            NordaZoDataset.Tables("Auctions").Rows.Remove(tRow)
+        End Try
+
+        Assert.True(File.Exists(tFolder & "7003.jpg"))
+        Assert.False(File.Exists(tFolder & "7004.jpg"))
+    End Sub
+
 End Class

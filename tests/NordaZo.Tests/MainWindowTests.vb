@@ -1,20 +1,22 @@
 ''' <summary>
 ''' The jobs the main window's menus, toolbar, timers and list start (frmMain.7.vb and its
-''' neighbours), each through the control the user works.
+''' neighbours), each through the control the user works, in the running program.
 ''' </summary>
+<Collection("Program")>
 Public Class MainWindowTests
 
     Private Shared ReadOnly Base As String = AppDomain.CurrentDomain.BaseDirectory
+    Private ReadOnly P As ProgramFixture
 
-    ' An empty data file, its tabs, columns and grid built as frmMain_Load builds them.
+    Public Sub New(ByVal Fixture As ProgramFixture)
+        P = Fixture
+    End Sub
+
+    ' The running program with no auctions.
     Private Shared Sub Fresh()
-        File.Delete(Base & "NordaZo.xml")
-        OpenDatabase()
-        Directory.CreateDirectory(Base & "Backups")
+        NordaZoDataset.Tables("Auctions").Rows.Clear()
+        NordaZoDataset.Tables("Settings").Rows(0)("PromptMode") = False
         BusyFlag = False
-        ShowTabs()
-        ShowColumns()
-        SelectedTab = fMain.Tabs.TabPages(0).Text.Trim
         LoadGrid()
     End Sub
 
@@ -28,6 +30,10 @@ Public Class MainWindowTests
         Assert.True(AddAuction(ItemNumber, "", False, tAuction))
     End Sub
 
+    Private Shared Function Row(ByVal ItemNumber As String) As DataRow
+        Return NordaZoDataset.Tables("Auctions").Rows(SeekRecord("Auctions", "ItemNumber", ItemNumber))
+    End Function
+
     Private Shared Function Listed() As String()
         Return fMain.lstAuctions.Items.Cast(Of ListViewItem).Select(Function(i) CStr(i.Tag)).ToArray()
     End Function
@@ -37,7 +43,7 @@ Public Class MainWindowTests
         fMain.lstAuctions.Items.Cast(Of ListViewItem).First(Function(i) i.Tag = ItemNumber).Selected = True
     End Sub
 
-    ' Plays the user in the file dialog a handler opens: types Name and presses Open or Save.
+    ' Plays the user in the next file dialog: types Name and presses Open or Save.
     Private Shared Function AnswerFileDialog(ByVal Name As String) As Timer
         Dim tTimer As New Timer With {.Interval = 300}
         AddHandler tTimer.Tick, Sub()
@@ -51,235 +57,249 @@ Public Class MainWindowTests
         Return tTimer
     End Function
 
+    ' Pumps the program's messages until Done or five seconds.
+    Private Shared Sub PumpUntil(ByVal Done As Func(Of Boolean))
+        Dim tUntil As Date = Now.AddSeconds(5)
+        Do Until Done() Or Now > tUntil
+            Application.DoEvents()
+        Loop
+    End Sub
+
     Private Shared Function LogText() As String
         Return String.Join(vbLf, fMain.lstLog.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text))
     End Function
 
-    ' Starts the eBay stand-in on a free port and points the program's proxy settings at it.
-    Private Shared Function StartEbay() As Process
-        Dim tListener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        tListener.Start()
-        Dim tPort As Integer = CType(tListener.LocalEndpoint, Net.IPEndPoint).Port
-        tListener.Stop()
-        Dim tExe As String = Path.GetFullPath(Base & "../../../EbayStandIn/Debug/net48/EbayStandIn.exe")
-        Dim tProcess As Process = Process.Start(New ProcessStartInfo("mono", """" & tExe & """ " & tPort) With {.UseShellExecute = False})
-        NordaZoDataset.Tables("Settings").Rows(0)("UseProxyServer") = True
-        NordaZoDataset.Tables("Settings").Rows(0)("ProxyAddress") = "127.0.0.1"
-        NordaZoDataset.Tables("Settings").Rows(0)("ProxyPort") = tPort.ToString
-        For i As Integer = 1 To 50
-            Try
-                Using tClient As New Net.Sockets.TcpClient("127.0.0.1", tPort)
-                End Using
-                Exit For
-            Catch
-                Threading.Thread.Sleep(100)
-            End Try
-        Next
-        Return tProcess
-    End Function
-
     <Fact>
     Public Sub NumberTypedInTheToolbarAndEnterAddsTheAuction()
-        Fresh()
+        P.Run(Sub()
+                  Fresh()
+                  NordaZoDataset.Tables("Settings").Rows(0)("ShowProperties") = False
+              End Sub)
         Dim tEbay As Process = StartEbay()
         Try
-            fMain.ToolStripTextBoxAddAuction.PerformClick()
-            Assert.Equal("", fMain.ToolStripTextBoxAddAuction.Text)
-            fMain.ToolStripTextBoxAddAuction.Text = "110000000001"
-            ' Enter in the box, as its text box hands the key to the ToolStripTextBox.
-            Dim tBox As TextBox = fMain.ToolStripTextBoxAddAuction.TextBox
-            GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(tBox, {New KeyPressEventArgs(ChrW(Keys.Enter))})
+            P.Run(Sub()
+                      fMain.ToolStripTextBoxAddAuction.PerformClick()
+                      Assert.Equal("", fMain.ToolStripTextBoxAddAuction.Text)
+                      fMain.ToolStripTextBoxAddAuction.Text = "110000000001"
+                      ' Enter in the box, as its text box hands the key to the ToolStripTextBox.
+                      Dim tBox As TextBox = fMain.ToolStripTextBoxAddAuction.TextBox
+                      GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(tBox, {New KeyPressEventArgs(ChrW(Keys.Enter))})
+                  End Sub)
         Finally
             tEbay.Kill()
         End Try
-        Assert.Equal({"110000000001"}, Listed())
-        Assert.Equal("Brass ship lantern", NordaZoDataset.Tables("Auctions").Rows(0)("Title"))
+        P.Run(Sub()
+                  Assert.Equal({"110000000001"}, Listed())
+                  Assert.Equal("Brass ship lantern", Row("110000000001")("Title"))
+              End Sub)
     End Sub
 
     <Fact>
-    Public Sub DroppedURLWithTheItemNumberInHexIsAdded()
-        Fresh()
-        Seed("120429689933")
-        Dim tData As New DataObject(DataFormats.Text, "http://www.example.com/itm/Blue-Vase-#ht_500wt_1156&hash=item1c0a2b3c4d:g:abc")
-        Dim tDrop As New DragEventArgs(tData, 0, 10, 10, DragDropEffects.Copy, DragDropEffects.Copy)
-        GetType(Control).GetMethod("OnDragDrop", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(fMain.lstAuctions, {tDrop})
-        Assert.Contains("Adding auction #120429689933", LogText())
+    Public Sub DroppedURLWithTheItemNumberInHexReachesAddAuction()
+        P.Run(Sub()
+                  Fresh()
+                  Seed("120429689933")
+                  Dim tData As New DataObject(DataFormats.Text, "http://www.example.com/itm/Blue-Vase-#ht_500wt_1156&hash=item1c0a2b3c4d:g:abc")
+                  Dim tDrop As New DragEventArgs(tData, 0, 10, 10, DragDropEffects.Copy, DragDropEffects.Copy)
+                  GetType(Control).GetMethod("OnDragDrop", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(fMain.lstAuctions, {tDrop})
+                  ' Listed already, so AddAuction stops before asking eBay.
+                  Assert.Contains("Adding auction #120429689933 to", LogText())
+              End Sub)
     End Sub
 
     <Fact>
     Public Sub CancelSnipeStopsTheSnipe()
-        Fresh()
-        Seed("130000000002")
-        Dim tRow As DataRow = NordaZoDataset.Tables("Auctions").Rows(SeekRecord("Auctions", "ItemNumber", "130000000002"))
-        tRow("MyBidAmount") = "7.00" : tRow("BidOnItem") = True
-        SelectOnly("130000000002")
-        Assert.True(fMain.ToolStripButtonCancelmySnipe.Enabled)
-        fMain.ToolStripButtonCancelmySnipe.PerformClick()
-        Assert.False(tRow("BidOnItem"))
-        Assert.False(fMain.ToolStripButtonCancelmySnipe.Enabled)
+        P.Run(Sub()
+                  Fresh()
+                  Seed("130000000002")
+                  Row("130000000002")("MyBidAmount") = "7.00"
+                  Row("130000000002")("BidOnItem") = True
+                  SelectOnly("130000000002")
+                  Assert.True(fMain.ToolStripButtonCancelmySnipe.Enabled)
+                  fMain.ToolStripButtonCancelmySnipe.PerformClick()
+                  Assert.False(Row("130000000002")("BidOnItem"))
+                  Assert.False(fMain.ToolStripButtonCancelmySnipe.Enabled)
+              End Sub)
     End Sub
 
     <Fact>
     Public Sub UndoBringsARemovedAuctionBack()
-        Fresh()
-        NordaZoDataset.Tables("Settings").Rows(0)("PromptMode") = False
-        Seed("130000000003")
-        SelectOnly("130000000003")
-        fMain.RemoveAuctionToolStripMenuItem.PerformClick()
-        Assert.Empty(Listed())
-        fMain.UndoToolStripMenuItem.PerformClick()
-        Assert.Equal({"130000000003"}, Listed())
-        Assert.True(SeekRecord("Auctions", "ItemNumber", "130000000003") > -1)
-        Assert.False(fMain.UndoToolStripMenuItem.Enabled)
+        P.Run(Sub()
+                  Fresh()
+                  Seed("130000000003")
+                  SelectOnly("130000000003")
+                  fMain.RemoveAuctionToolStripMenuItem.PerformClick()
+                  Assert.Empty(Listed())
+                  fMain.UndoToolStripMenuItem.PerformClick()
+                  Assert.Equal({"130000000003"}, Listed())
+                  Assert.Equal("Vase 130000000003", Row("130000000003")("Title"))
+                  Assert.False(fMain.UndoToolStripMenuItem.Enabled)
+              End Sub)
     End Sub
 
     <Fact>
     Public Sub SelectAllSelectsEveryRow()
-        Fresh()
-        Seed("130000000004")
-        Seed("130000000005")
-        fMain.SelectAllToolStripMenuItem.PerformClick()
-        Assert.Equal(2, fMain.lstAuctions.SelectedItems.Count)
+        P.Run(Sub()
+                  Fresh()
+                  Seed("130000000004")
+                  Seed("130000000005")
+                  fMain.SelectAllToolStripMenuItem.PerformClick()
+                  Assert.Equal(2, fMain.lstAuctions.SelectedItems.Count)
+              End Sub)
     End Sub
 
     <Fact>
     Public Sub FilterHidesWatchedAuctionsUntilShowAll()
-        Fresh()
-        Seed("130000000006")
-        Try
-            fMain.mnuFilter.Show(fMain, 0, 0)
-            fMain.AuctionsImWatchingToolStripMenuItem1.Select()
-            fMain.AuctionsImWatchingToolStripMenuItem1.PerformClick()
-            Assert.True(fMain.mnuFilter.Visible)
-            fMain.mnuFilter.Close()
-            Assert.False(fMain.AuctionsImWatchingToolStripMenuItem1.Checked)
-            Assert.Empty(Listed())
-        Finally
-            fMain.mnuFilter.Show(fMain, 0, 0)
-            fMain.ShowAllAuctionsToolStripMenuItem1.PerformClick()
-            fMain.mnuFilter.Close()
-        End Try
-        Assert.Equal({"130000000006"}, Listed())
+        P.Run(Sub()
+                  Fresh()
+                  Seed("130000000006")
+                  Try
+                      fMain.mnuFilter.Show(fMain, 0, 0)
+                      fMain.AuctionsImWatchingToolStripMenuItem1.Select()
+                      fMain.AuctionsImWatchingToolStripMenuItem1.PerformClick()
+                      Assert.True(fMain.mnuFilter.Visible)
+                      fMain.mnuFilter.Close()
+                      Assert.False(fMain.AuctionsImWatchingToolStripMenuItem1.Checked)
+                      Assert.Empty(Listed())
+                  Finally
+                      fMain.mnuFilter.Show(fMain, 0, 0)
+                      fMain.ShowAllAuctionsToolStripMenuItem1.PerformClick()
+                      fMain.mnuFilter.Close()
+                  End Try
+                  Assert.Equal({"130000000006"}, Listed())
+              End Sub)
     End Sub
 
     <Fact>
     Public Sub BlacklistItemRemovesTheSellerItNames()
-        Fresh()
-        Seed("130000000007", "shady")
-        Dim tBlack As DataRow = NordaZoDataset.Tables("Blacklist").NewRow()
-        tBlack("UserID") = "shady" : tBlack("Reason") = "late"
-        NordaZoDataset.Tables("Blacklist").Rows.Add(tBlack)
-        SelectOnly("130000000007")
-        Assert.Equal("Remove Seller to Blacklist", fMain.mnuAuctionsAddToBlacklist.Text)
-        fMain.mnuAuctionsAddToBlacklist.PerformClick()
-        Assert.False(IsBlacklisted("shady"))
+        P.Run(Sub()
+                  Fresh()
+                  Seed("130000000007", "shady")
+                  Dim tBlack As DataRow = NordaZoDataset.Tables("Blacklist").NewRow()
+                  tBlack("UserID") = "shady" : tBlack("Reason") = "late"
+                  NordaZoDataset.Tables("Blacklist").Rows.Add(tBlack)
+                  SelectOnly("130000000007")
+                  Assert.Equal("Remove Seller to Blacklist", fMain.mnuAuctionsAddToBlacklist.Text)
+                  fMain.mnuAuctionsAddToBlacklist.PerformClick()
+                  Assert.False(IsBlacklisted("shady"))
+              End Sub)
     End Sub
 
     <Fact>
     Public Sub RestoreBackupBringsTheBackedUpRowsBack()
-        Fresh()
-        Seed("130000000008")
-        File.Copy(Base & "NordaZo.xml", Base & "Backups\test.xml", True)
-        NordaZoDataset.Tables("Settings").Rows(0)("PromptMode") = False
-        SelectOnly("130000000008")
-        fMain.RemoveAuctionToolStripMenuItem.PerformClick()
-        Dim tTimer As Timer = AnswerFileDialog(Base & "Backups/test.xml")
-        Try
-            fMain.RestoreBackupToolStripMenuItem.PerformClick()
-        Finally
-            tTimer.Stop()
-        End Try
-        Assert.Equal({"130000000008"}, Listed())
+        P.Run(Sub()
+                  Fresh()
+                  Seed("130000000008")
+                  File.Copy(Base & "NordaZo.xml", Base & "Backups/test.xml", True)
+                  SelectOnly("130000000008")
+                  fMain.RemoveAuctionToolStripMenuItem.PerformClick()
+                  Dim tTimer As Timer = AnswerFileDialog(Base & "Backups/test.xml")
+                  Try
+                      fMain.RestoreBackupToolStripMenuItem.PerformClick()
+                  Finally
+                      tTimer.Stop()
+                  End Try
+                  Assert.Equal({"130000000008"}, Listed())
+              End Sub)
     End Sub
 
     <Fact>
     Public Sub ImportAuctionsReadsBackTheExportedCSV()
-        Fresh()
-        Seed("130000000009")
-        NordaZoDataset.Tables("Auctions").Rows(0)("MyBidAmount") = "9.50"
-        Dim tTimer As Timer = AnswerFileDialog(Base & "export.csv")
-        Try
-            ExportAuctions("")
-            NordaZoDataset.Tables("Auctions").Rows(0).Delete()
-            LoadGrid()
-            tTimer = AnswerFileDialog(Base & "export.csv")
-            fMain.ImportAuctionsToolStripMenuItem.PerformClick()
-        Finally
-            tTimer.Stop()
-        End Try
-        Assert.Equal({"130000000009"}, Listed())
-        Dim tRow As DataRow = NordaZoDataset.Tables("Auctions").Rows(SeekRecord("Auctions", "ItemNumber", "130000000009"))
-        Assert.Equal("Vase 130000000009", tRow("Title"))
-        Assert.Equal("9.50", tRow("MyBidAmount"))
+        P.Run(Sub()
+                  Fresh()
+                  Seed("130000000009")
+                  Row("130000000009")("MyBidAmount") = "9.50"
+                  File.Delete(Base & "export.csv")
+                  Dim tTimer As Timer = AnswerFileDialog(Base & "export.csv")
+                  Try
+                      ExportAuctions("")
+                      Fresh()
+                      tTimer = AnswerFileDialog(Base & "export.csv")
+                      fMain.ImportAuctionsToolStripMenuItem.PerformClick()
+                  Finally
+                      tTimer.Stop()
+                  End Try
+                  Assert.Equal({"130000000009"}, Listed())
+                  Assert.Equal("Vase 130000000009", Row("130000000009")("Title"))
+                  Assert.Equal("9.50", Row("130000000009")("MyBidAmount"))
+              End Sub)
     End Sub
 
     <Fact>
     Public Sub MassBidFileArmsTheSnipes()
-        Fresh()
-        Seed("130000000010")
-        File.WriteAllText(Base & "massbid.txt", "130000000010, 11.25" & vbCrLf)
-        Dim tTimer As Timer = AnswerFileDialog(Base & "massbid.txt")
-        Try
-            fMain.AuctionsToolStripMenuItem.PerformClick()
-        Finally
-            tTimer.Stop()
-        End Try
-        Dim tRow As DataRow = NordaZoDataset.Tables("Auctions").Rows(SeekRecord("Auctions", "ItemNumber", "130000000010"))
-        Assert.Equal("11.25", tRow("MyBidAmount"))
-        Assert.True(tRow("BidOnItem"))
+        P.Run(Sub()
+                  Fresh()
+                  Seed("130000000010")
+                  File.WriteAllText(Base & "massbid.txt", "130000000010, 11.25" & vbCrLf)
+                  Dim tTimer As Timer = AnswerFileDialog(Base & "massbid.txt")
+                  Try
+                      fMain.AuctionsToolStripMenuItem.PerformClick()
+                  Finally
+                      tTimer.Stop()
+                  End Try
+                  Assert.Equal("11.25", Row("130000000010")("MyBidAmount"))
+                  Assert.True(Row("130000000010")("BidOnItem"))
+              End Sub)
     End Sub
 
     <Fact>
     Public Sub SearchGrabberSavesACopiedSearch()
-        Fresh()
-        Dim tURL As String = "http://shop.ebay.com/i.html?_nkw=blue+vase&_sacat=0"
-        Clipboard.SetText(tURL)
-        fMain.tmrSearchGrabber.Enabled = True
-        Dim tUntil As Date = Now.AddSeconds(5)
-        Do While NordaZoDataset.Tables("Searches").Rows.Count = 0 And Now < tUntil
-            Application.DoEvents()
-        Loop
-        fMain.tmrSearchGrabber.Enabled = False
-        Assert.Equal(0, SeekRecord("Searches", "URL", tURL))
-        Assert.Equal("blue vase", NordaZoDataset.Tables("Searches").Rows(0)("Name"))
-        Assert.Contains(fMain.SearchToolStripMenuItem1.DropDownItems.Cast(Of ToolStripItem), Function(i) i.Text = "blue vase")
+        P.Run(Sub()
+                  Dim tURL As String = "http://shop.ebay.com/i.html?_nkw=blue+vase&_sacat=0"
+                  Clipboard.SetText(tURL)
+                  fMain.tmrSearchGrabber.Enabled = True
+                  PumpUntil(Function() SeekRecord("Searches", "URL", tURL) > -1)
+                  fMain.tmrSearchGrabber.Enabled = False
+                  Assert.Equal("blue vase", NordaZoDataset.Tables("Searches").Rows(SeekRecord("Searches", "URL", tURL))("Name"))
+                  Assert.Contains(fMain.SearchToolStripMenuItem1.DropDownItems.Cast(Of ToolStripItem), Function(i) i.Text = "blue vase")
+              End Sub)
     End Sub
 
     <Fact>
     Public Sub TrayItemTurnsTheAuctionGrabberOnAndOff()
-        Fresh()
-        Dim tWas As Boolean = fMain.AuctionGrabberToolStripMenuItem.Checked
-        fMain.AuctionGrabberToolStripMenuItem.PerformClick()
-        Assert.Equal(Not tWas, CBool(NordaZoDataset.Tables("Settings").Rows(0)("UseAuctionGrabber")))
-        Assert.Equal(Not tWas, fMain.tmrAuctionGrabber.Enabled)
-        fMain.AuctionGrabberToolStripMenuItem.PerformClick()
-        Assert.Equal(tWas, fMain.tmrAuctionGrabber.Enabled)
+        P.Run(Sub()
+                  Dim tWas As Boolean = fMain.AuctionGrabberToolStripMenuItem.Checked
+                  fMain.AuctionGrabberToolStripMenuItem.PerformClick()
+                  Assert.Equal(Not tWas, CBool(NordaZoDataset.Tables("Settings").Rows(0)("UseAuctionGrabber")))
+                  Assert.Equal(Not tWas, fMain.tmrAuctionGrabber.Enabled)
+                  fMain.AuctionGrabberToolStripMenuItem.PerformClick()
+                  Assert.Equal(tWas, fMain.tmrAuctionGrabber.Enabled)
+              End Sub)
     End Sub
 
     <Fact>
     Public Sub ReorderedColumnsAreKeptInTheColumnsTable()
-        Fresh()
-        Seed("130000000011")
-        Dim tLast As Integer = fMain.lstAuctions.Columns.Count - 1
-        Dim tName As String = NordaZoDataset.Tables("Columns").Rows(tLast)("Name")
-        fMain.lstAuctions.Columns(tLast).DisplayIndex = 1
-        fMain.tmrSaveColumnOrder.Enabled = True
-        Dim tUntil As Date = Now.AddSeconds(5)
-        Do While fMain.tmrSaveColumnOrder.Enabled And Now < tUntil
-            Application.DoEvents()
-        Loop
-        Assert.Equal(tName, NordaZoDataset.Tables("Columns").Rows(1)("Name"))
-        Assert.Equal(tName, fMain.lstAuctions.Columns(1).Text)
+        P.Run(Sub()
+                  Fresh()
+                  Seed("130000000011")
+                  Dim tColumns As DataTable = NordaZoDataset.Tables("Columns").Copy()
+                  Dim tLast As Integer = fMain.lstAuctions.Columns.Count - 1
+                  Dim tName As String = tColumns.Rows(tLast)("Name")
+                  Try
+                      fMain.lstAuctions.Columns(tLast).DisplayIndex = 1
+                      fMain.tmrSaveColumnOrder.Enabled = True
+                      PumpUntil(Function() Not fMain.tmrSaveColumnOrder.Enabled)
+                      Assert.Equal(tName, NordaZoDataset.Tables("Columns").Rows(1)("Name"))
+                      Assert.Equal(tName, fMain.lstAuctions.Columns(1).Text)
+                  Finally
+                      NordaZoDataset.Tables("Columns").Rows.Clear()
+                      NordaZoDataset.Tables("Columns").Merge(tColumns)
+                      ShowColumns()
+                      LoadGrid()
+                  End Try
+              End Sub)
     End Sub
 
     <Fact>
     Public Sub ClosingTheWindowHidesTheProgramToTheTray()
-        Fresh()
-        ClosingProgram = False
-        fMain.Show()
-        fMain.Close()
-        Assert.False(fMain.IsDisposed)
-        Assert.False(fMain.ShowInTaskbar)
+        P.Run(Sub()
+                  ClosingProgram = False
+                  fMain.Close()
+                  Assert.False(fMain.IsDisposed)
+                  Assert.False(fMain.ShowInTaskbar)
+                  fMain.WindowState = FormWindowState.Normal
+                  fMain.ShowInTaskbar = True
+              End Sub)
     End Sub
 
 End Class

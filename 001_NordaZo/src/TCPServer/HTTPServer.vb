@@ -10,9 +10,13 @@ Public Class HTTPServer
     Public WithEvents cServer As New ThreadedServer
 
     Public Sub StartServer()
-        ' A new ThreadedServer each start, so a stopped one's listener thread can't clear the new one's isRunning.
+        ' Options starts it on each Apply and a first run's start-up starts it again: one already
+        ' listening on the port carries on. Otherwise a new ThreadedServer, so a stopped one's
+        ' listener thread can't clear the new one's isRunning.
+        Dim Port As Integer = Val(NordaZoDataset.Tables("Settings").Rows(0)("WebServerPort"))
+        If cServer.isRunning And cServer.LocalPort = Port Then Exit Sub
         cServer = New ThreadedServer
-        cServer.LocalPort = Val(NordaZoDataset.Tables("Settings").Rows(0)("WebServerPort"))
+        cServer.LocalPort = Port
         cServer.StartServer()
     End Sub
 
@@ -51,7 +55,7 @@ Public Class HTTPServer
                 Case ".html", ".htm" : ContentType = "text/html"
                 Case ".gif" : ContentType = "image/gif"
             End Select
-            sender.SendData("HTTP/1.1 200 OK" & vbCrLf & "Content-Type: " & ContentType & vbCrLf & "Content-Length: " & New IO.FileInfo(FileName).Length & vbCrLf & "Cache-Control: no-cache" & vbCrLf & "Connection: close" & vbCrLf & vbCrLf)
+            sender.SendData("HTTP/1.1 200 OK" & vbCrLf & "Content-Type: " & ContentType & vbCrLf & "Content-Length: " & New IO.FileInfo(FileName).Length & vbCrLf & "Connection: close" & vbCrLf & vbCrLf)
             sender.SendFile(FileName)
         Else
             sender.SendData("HTTP/1.1 404 Not Found" & vbCrLf & "Content-Length: 0" & vbCrLf & "Connection: close" & vbCrLf & vbCrLf)
