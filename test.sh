@@ -5,8 +5,9 @@ cd "$(dirname "$0")"
 export MONO_IOMAP=all
 dotnet build stubs/EbayStandIn/EbayStandIn.vbproj -nologo -v q || exit 1
 dotnet build tests/ZendeTro.Tests/ZendeTro.Tests.csproj -nologo -v q || exit 1
+dotnet build tests/NordaZo.Tests/NordaZo.Tests.vbproj -nologo -v q || exit 1
 passed=0; failed=0; rc=0
-for t in tests/ZendeTro.Tests/bin/Debug/net48/ZendeTro.Tests.dll; do
+for t in tests/ZendeTro.Tests/bin/Debug/net48/ZendeTro.Tests.dll tests/NordaZo.Tests/bin/Debug/net48/NordaZo.Tests.dll; do
   d=$(dirname "$t"); n=$(basename "$t")
   (cd "$d" && timeout 1500 xvfb-run -a -s "-screen 0 1280x1024x24" mono xunit.console.exe "$n" -noappdomain -parallel none -xml results.xml) || rc=1
   p=$(grep -o 'passed="[0-9]*"' "$d/results.xml" 2>/dev/null | head -1 | tr -dc 0-9); f=$(grep -o 'failed="[0-9]*"' "$d/results.xml" 2>/dev/null | head -1 | tr -dc 0-9)

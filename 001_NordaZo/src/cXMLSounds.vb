@@ -46,9 +46,10 @@ Public Class cXMLSounds
     End Sub
 
     ''' <summary>
-    ''' Writes every record to the file.
+    ''' Writes every record to the file, making its scheme folder when it is missing.
     ''' </summary>
     Public Sub Update()
+        Directory.CreateDirectory(strFilename.Substring(0, strFilename.LastIndexOfAny(New Char() {"\"c, "/"c})))
         dsScheme.WriteXml(strFilename)
     End Sub
 

@@ -4,6 +4,10 @@ Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
     Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' Mono raises Load again whenever a ShowInTaskbar change recreates the window (first
+        ' activation, HideProgram); the program loads once.
+        If Loaded Then Exit Sub
+        Loaded = True
 
         Dim Splash As frmSplash
         Splash = New frmSplash()

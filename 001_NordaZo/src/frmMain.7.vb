@@ -27,9 +27,10 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' The box starts with a grey hint, which goes on the first click.
+    ''' The box starts with a grey hint, which goes on the first click. Mono's ToolStripTextBox
+    ''' does not pass on its text box's Click, so the box's Enter clears it too.
     ''' </summary>
-    Private Sub ToolStripTextBoxAddAuction_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripTextBoxAddAuction.Click
+    Private Sub ToolStripTextBoxAddAuction_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripTextBoxAddAuction.Click, ToolStripTextBoxAddAuction.Enter
         If ToolStripTextBoxAddAuction.ForeColor = SystemColors.GrayText Then
             ToolStripTextBoxAddAuction.Text = ""
             ToolStripTextBoxAddAuction.ForeColor = SystemColors.WindowText
@@ -257,6 +258,7 @@ Partial Public Class frmMain
             Auction.CurrentBid = Values(11)
             Auction.StartingBid = Values(12)
             Auction.DutchBidders = Values(13)
+            Auction.Bidders = ""
             Auction.eBayMotors = CBool(Values(14))
             TabName = Values(15)
             If SeekRecord("Tabs", "Name", TabName) = -1 Then TabName = SelectedTab
@@ -489,6 +491,11 @@ Partial Public Class frmMain
 #End Region
 
 #Region "Tray and Closing"
+    ''' <summary>
+    ''' Set by the first frmMain_Load.
+    ''' </summary>
+    Private Loaded As Boolean
+
     ''' <summary>
     ''' The reverse of HideProgram.
     ''' </summary>

@@ -1358,7 +1358,7 @@ Module modNordaZo
             tStreamWriter.Write(",ExpensesMyBid")
             tStreamWriter.Write(",ExpensesShipping")
             tStreamWriter.Write(",ExpensesInsurance")
-            tStreamWriter.Write(",ExpensesSaleTax")
+            tStreamWriter.Write(",ExpensesSalesTax")
             tStreamWriter.Write(",PurchaseStatus")
             tStreamWriter.WriteLine()
 

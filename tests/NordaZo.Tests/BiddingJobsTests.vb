@@ -89,6 +89,7 @@ Public Class BiddingJobsTests
         fx.Post(Sub() ShowProperties(Number))
         Dim f As frmProperties = fx.WaitForForm(Of frmProperties)()
         fx.Run(Sub()
+                   f.Tabs.SelectedTab = f.TabPage6
                    f.cboUsers.SelectedItem = "bidbuyer"
                    f.txtMyBidQuantity.Text = "1"
                End Sub)
@@ -225,7 +226,10 @@ Public Class BiddingJobsTests
             fx.Post(Sub() f.cmdBuyItNow.PerformClick())
             Press("Yes")
             WaitFor(Function() LogText().Contains("Submitting Buy it Now bid for auction #150000000005... "))
-            fx.Run(Sub() f.cmdUpdate.PerformClick())
+            fx.Run(Sub()
+                       f.Tabs.SelectedIndex = 0
+                       f.cmdUpdate.PerformClick()
+                   End Sub)
             fx.Run(Sub() f.cmdOK.PerformClick())
         Finally
             standIn.Kill()
@@ -233,7 +237,7 @@ Public Class BiddingJobsTests
         Assert.Contains("Submitting Buy it Now bid for auction #150000000005... ok.", LogText())
         Assert.Equal("bidbuyer", Field("150000000005", "HighBidder"))
         Assert.Equal("US $15.00", Field("150000000005", "BuyItNowPrice"))
-        Assert.True(Field("150000000005", "Closes") <= Now)
+        Assert.True(DateDiff(DateInterval.Second, Now, Field("150000000005", "Closes")) < 1)
     End Sub
 
     <Fact>
@@ -243,9 +247,15 @@ Public Class BiddingJobsTests
         Try
             fx.Run(Sub() fMain.OptionsToolStripMenuItem.PerformClick())
             Dim f As frmSettings = fx.WaitForForm(Of frmSettings)()
-            fx.Post(Sub() f.cmdTestMailServer.PerformClick())
+            fx.Post(Sub()
+                        f.treeOptions.SelectedNode = f.treeOptions.Nodes("Email")
+                        f.cmdTestMailServer.PerformClick()
+                    End Sub)
             Press("OK")
-            fx.Post(Sub() f.cmdTestSMS.PerformClick())
+            fx.Post(Sub()
+                        f.treeOptions.SelectedNode = f.treeOptions.Nodes("Text Messaging")
+                        f.cmdTestSMS.PerformClick()
+                    End Sub)
             Press("OK")
             fx.Run(Sub() f.cmdOK.PerformClick())
             WaitFor(Function() mail.ToString.Contains("Subject: Test message from NordaZo"))

@@ -292,9 +292,10 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub ClosingTheWindowHidesTheProgramToTheTray()
+        P.Run(Sub() ClosingProgram = False)
+        P.Post(Sub() fMain.Close())
+        Threading.Thread.Sleep(2000)
         P.Run(Sub()
-                  ClosingProgram = False
-                  fMain.Close()
                   Assert.False(fMain.IsDisposed)
                   Assert.False(fMain.ShowInTaskbar)
                   fMain.WindowState = FormWindowState.Normal

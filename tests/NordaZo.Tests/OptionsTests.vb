@@ -10,9 +10,9 @@ Public Class OptionsTests
         fx = fixture
     End Sub
 
-    ' Opens Options as the program does (modal) and returns it once it shows.
-    Private Function OpenOptions() As frmSettings
-        fx.Post(Sub() Call New frmSettings().ShowDialog())
+    ' Opens Options as the program does (modal) on a page, and returns it once it shows.
+    Private Function OpenOptions(ByVal Page As String) As frmSettings
+        fx.Post(Sub() Call New frmSettings With {.StartingTab = Page}.ShowDialog())
         Return fx.WaitForForm(Of frmSettings)()
     End Function
 
@@ -40,7 +40,7 @@ Public Class OptionsTests
 
     <Fact>
     Public Sub SettingOkdIsStoredAndReloads()
-        Dim f As frmSettings = OpenOptions()
+        Dim f As frmSettings = OpenOptions("General")
         fx.Run(Sub()
                    f.treeOptions.SelectedNode = f.treeOptions.Nodes("Proxy")
                    Assert.Equal("Proxy", f.Pane.SelectedTab.Text)
@@ -48,14 +48,14 @@ Public Class OptionsTests
                    f.cmdOK.PerformClick()
                End Sub)
         Assert.Equal("office", fx.Run(Function() CStr(NordaZoDataset.Tables("Settings").Rows(0)("ProxyDomain"))))
-        f = OpenOptions()
+        f = OpenOptions("Proxy")
         Assert.Equal("office", fx.Run(Function() f.txtProxyDomain.Text))
         fx.Run(Sub() f.cmdCancel.PerformClick())
     End Sub
 
     <Fact>
     Public Sub CancelPutsBackALiveTabEdit()
-        Dim f As frmSettings = OpenOptions()
+        Dim f As frmSettings = OpenOptions("Tabs")
         Dim tabs As Integer = fx.Run(Function() NordaZoDataset.Tables("Tabs").Rows.Count)
         fx.Post(Sub() f.cmdAddTab.PerformClick())
         Answer("Garden")
@@ -73,7 +73,7 @@ Public Class OptionsTests
                    NordaZoDataset.Tables("Settings").Rows(0)("ProxyAddress") = "127.0.0.1"
                    NordaZoDataset.Tables("Settings").Rows(0)("ProxyPort") = "1"
                End Sub)
-        Dim f As frmSettings = OpenOptions()
+        Dim f As frmSettings = OpenOptions("eBay Accounts")
         fx.Post(Sub() f.cmdAccountAdd.PerformClick())
         Answer("optionsbuyer")
         Answer("s3cret pass")

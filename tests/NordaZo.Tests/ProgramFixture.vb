@@ -29,9 +29,15 @@ Public Class ProgramFixture
     End Sub
 
     Private Sub UiMain()
+        ' An error no program code handles ends the start; after the start it is written out, as
+        ' the runtime's own error dialog would block every later test.
         AddHandler Application.ThreadException, Sub(s, e)
-                                                    If startError Is Nothing Then startError = e.Exception
-                                                    started.Set()
+                                                    If started.WaitOne(0) Then
+                                                        Console.Error.WriteLine("NordaZo UI thread: " & e.Exception.ToString)
+                                                    Else
+                                                        startError = e.Exception
+                                                        started.Set()
+                                                    End If
                                                 End Sub
         Try
             Dim main As frmMain = Globals.fMain
