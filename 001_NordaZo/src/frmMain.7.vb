@@ -141,6 +141,8 @@ Partial Public Class frmMain
         Dim OrganizeSearches As New cOrganizeSearches
 
         OrganizeSearches.ShowDialog()
+        ' Mono raises FormClosing before the Rename or Delete click that closes the dialog, so the menu is drawn again here.
+        DrawSearchesMenu()
     End Sub
 
     Private Sub SearchToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SearchToolStripMenuItem.Click

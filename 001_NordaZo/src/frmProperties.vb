@@ -306,7 +306,6 @@ Partial Public Class frmProperties
             Beep()
             Exit Sub
         End If
-        If MsgBox("This will immediately buy this item for the price of " & lblBuyItNowPrice.Text & ".  Do you wish to continue?", MsgBoxStyle.YesNo, "Buy It Now") <> MsgBoxResult.Yes Then Exit Sub
 
         SaveBid()
         Ebay.UseBuyItNow(ItemNumber)

@@ -517,7 +517,7 @@ Module modInternet
 
         'log for timeouts or drops
         If HTML = "" AndAlso (HTTPLastStatus <> "404" And
-            InStr(1, URL.ToLower, "http://www.dalridexware.com") <= 0 And
+            InStr(1, URL.ToLower, "http://www.galvaza.example") <= 0 And
             InStr(1, URL.ToLower, "http://www.google.com") <= 0) Then
 
 
@@ -624,7 +624,7 @@ Module modInternet
 
             'log for timeouts or drops
             If HTML = "" AndAlso (HTTPLastStatus <> "404" And
-                InStr(1, URL.ToLower, "http://www.dalridexware.com") <= 0 And
+                InStr(1, URL.ToLower, "http://www.galvaza.example") <= 0 And
                 InStr(1, URL.ToLower, "http://www.google.com") <= 0) Then
 
 

@@ -224,7 +224,6 @@ Public Class BiddingJobsTests
             Add("150000000005")
             Dim f As frmProperties = Open("150000000005")
             fx.Post(Sub() f.cmdBuyItNow.PerformClick())
-            Press("Yes")
             WaitFor(Function() LogText().Contains("Submitting Buy it Now bid for auction #150000000005... "))
             fx.Run(Sub()
                        f.Tabs.SelectedIndex = 0

@@ -56,7 +56,7 @@ Public Class InternetTests
     <Fact>
     Public Sub ClassicRequestKeepsCookiesAndReturnsPage()
         Dim tUser As DataRow = NordaZoDataset.Tables("Users").NewRow()
-        tUser("UserID") = "classic" : tUser("Cookies") = ""
+        tUser("UserID") = "classic" : tUser("Cookies") = "" : tUser("AdultLogin") = False
         NordaZoDataset.Tables("Users").Rows.Add(tUser)
         Dim tPort As Integer = Serve(Function(l) Reply(Encoding.ASCII.GetBytes("<html>item page</html>"), "text/html",
                                                        "Set-Cookie: ebay=%5Esbf; Domain=.ebay.com,s=SESSION1; Domain=.ebay.com" & vbCrLf))

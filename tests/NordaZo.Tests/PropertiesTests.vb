@@ -19,7 +19,7 @@ Public Class PropertiesTests
                    For Each tName As String In {"alice", "bob"}
                        If SeekRecord("Users", "UserID", tName) > -1 Then Continue For
                        Dim tUser As DataRow = NordaZoDataset.Tables("Users").NewRow()
-                       tUser("UserID") = tName : tUser("Password") = ""
+                       tUser("UserID") = tName : tUser("Password") = "" : tUser("AdultLogin") = False
                        NordaZoDataset.Tables("Users").Rows.Add(tUser)
                    Next
                    For Each tItem As String In ItemNumbers

@@ -115,7 +115,8 @@ Public Class RemainingJobsTests
         Dim standIn As Process = StartEbay(Store())
         Try
             fx.Post(Sub() fMain.IveWonToolStripMenuItem.PerformClick())
-            ChooseAccountUntil(Function() LogText().Contains("Searching for items you have won... complete.") AndAlso SeekRecord("Auctions", "ItemNumber", "150000000003") > -1)
+            ' The address is read when the item is added closed, or else at its final update.
+            ChooseAccountUntil(Function() LogText().Contains("Searching for items you have won... complete.") AndAlso CStr(Field("150000000001", "SellerEmailAddress")) <> "")
         Finally
             standIn.Kill()
         End Try
@@ -242,32 +243,45 @@ Public Class RemainingJobsTests
         fx.Post(Sub() fMain.AddToSearchesToolStripMenuItem.PerformClick())
         Answer("http://shop.ebay.com/i.html?_nkw=tin+soldier")
         Answer("soldiers")
-        Assert.Contains(fx.Run(Function() fMain.SearchToolStripMenuItem1.DropDownItems.Cast(Of ToolStripItem).Select(Function(i) i.Text).ToList), Function(t) t = "soldiers")
+        WaitFor(Function() fMain.SearchToolStripMenuItem1.DropDownItems.Cast(Of ToolStripItem).Any(Function(i) i.Text = "soldiers"), 10)
         fx.Post(Sub() fMain.OrganizeSearchesToolStripMenuItem.PerformClick())
         Dim o As cOrganizeSearches = fx.WaitForForm(Of cOrganizeSearches)()
         fx.Run(Sub() o.lstSearches.SelectedItem = "soldiers")
         fx.Post(Sub() o.cmdRename.PerformClick())
         Answer("tin soldiers")
+        WaitFor(Function() SeekRecord("Searches", "Name", "tin soldiers") > -1, 10)
         Assert.Equal("http://shop.ebay.com/i.html?_nkw=tin+soldier", fx.Run(Function() NordaZoDataset.Tables("Searches").Rows(SeekRecord("Searches", "Name", "tin soldiers"))("URL")))
+        ' Rename and Delete close the dialog (their DialogResult is Cancel), so it is opened again.
+        Do While fx.Run(Function() o.Visible)
+            Thread.Sleep(100)
+        Loop
+        fx.Post(Sub() fMain.OrganizeSearchesToolStripMenuItem.PerformClick())
+        o = fx.WaitForForm(Of cOrganizeSearches)()
         fx.Run(Sub()
+                   o.lstSearches.SelectedItem = "tin soldiers"
                    o.cmdDelete.PerformClick()
-                   o.cmdClose.PerformClick()
                End Sub)
+        Dim limit As Date = Now.AddSeconds(5)
+        Do While fx.Run(Function() fMain.SearchToolStripMenuItem1.DropDownItems.Count > 3) And Now < limit
+            Thread.Sleep(100)
+        Loop
         Assert.Equal(-1, fx.Run(Function() SeekRecord("Searches", "Name", "tin soldiers")))
         Assert.DoesNotContain(fx.Run(Function() fMain.SearchToolStripMenuItem1.DropDownItems.Cast(Of ToolStripItem).Select(Function(i) i.Text).ToList), Function(t) t.Contains("soldiers"))
     End Sub
 
     <Fact>
     Public Sub SellerBlacklistedFromTheGridIsColouredAndOptionsRemovesIt()
+        fx.Run(Sub() NordaZoDataset.Tables("Settings").Rows(0)("ColorGridBackgrounds") = False)
         Seed("150000000041", "", Now.AddDays(1), "", "sharpdealer")
         SelectOnly("150000000041")
         fx.Post(Sub() fMain.mnuAuctionsAddToBlacklist.PerformClick())
         Answer("never shipped")
-        Assert.Equal(Color.FromArgb(fx.Run(Function() CInt(NordaZoDataset.Tables("Settings").Rows(0)("GridTextColorBlacklist")))).ToArgb,
-                     fx.Run(Function() fMain.lstAuctions.Items.Cast(Of ListViewItem).First(Function(i) CStr(i.Tag) = "150000000041").ForeColor.ToArgb))
+        WaitFor(Function() fMain.lstAuctions.Items.Cast(Of ListViewItem).First(Function(i) CStr(i.Tag) = "150000000041").ForeColor.ToArgb =
+                           CInt(NordaZoDataset.Tables("Settings").Rows(0)("GridTextColorBlacklist")), 10)
         fx.Run(Sub() fMain.OptionsToolStripMenuItem.PerformClick())
         Dim f As frmSettings = fx.WaitForForm(Of frmSettings)()
         fx.Run(Sub()
+                   f.treeOptions.SelectedNode = f.treeOptions.Nodes("Blacklist")
                    f.lstBlacklist.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "sharpdealer").Selected = True
                    f.cmdBlacklistRemove.PerformClick()
                    f.cmdOK.PerformClick()
@@ -291,20 +305,29 @@ Public Class RemainingJobsTests
 
     <Fact>
     Public Sub TabAddedAndRenamedInOptionsTakesTheAuctionMovedToIt()
-        Seed("150000000061", "", Now.AddDays(1))
+        Seed("150000000061", "Auctions", Now.AddDays(1))
         fx.Run(Sub() fMain.OptionsToolStripMenuItem.PerformClick())
         Dim f As frmSettings = fx.WaitForForm(Of frmSettings)()
+        fx.Run(Sub() f.treeOptions.SelectedNode = f.treeOptions.Nodes("Tabs"))
         fx.Post(Sub() f.cmdAddTab.PerformClick())
         Answer("Garage")
-        fx.Run(Sub() f.cmdOK.PerformClick())
+        WaitFor(Function() SeekRecord("Tabs", "Name", "Garage") > -1, 10)
+        fx.Run(Sub()
+                   f.cmdOK.PerformClick()
+                   fMain.Tabs.SelectedIndex = 0
+               End Sub)
         SelectOnly("150000000061")
         fx.Run(Sub() fMain.mnuAuctionsChangeTab.MenuItems.Cast(Of MenuItem).First(Function(m) m.Text = "Garage").PerformClick())
         Assert.Equal("Garage", Field("150000000061", "Tab"))
         fx.Run(Sub() fMain.OptionsToolStripMenuItem.PerformClick())
         f = fx.WaitForForm(Of frmSettings)()
-        fx.Run(Sub() f.lstTabs.SelectedItem = "Garage")
+        fx.Run(Sub()
+                   f.treeOptions.SelectedNode = f.treeOptions.Nodes("Tabs")
+                   f.lstTabs.SelectedItem = "Garage"
+               End Sub)
         fx.Post(Sub() f.cmdModifyTab.PerformClick())
         Answer("Shed")
+        WaitFor(Function() SeekRecord("Tabs", "Name", "Shed") > -1, 10)
         fx.Run(Sub() f.cmdOK.PerformClick())
         Assert.Equal("Shed", Field("150000000061", "Tab"))
         Assert.Contains(fx.Run(Function() fMain.Tabs.TabPages.Cast(Of TabPage).Select(Function(t) t.Text.Trim).ToList), Function(t) t = "Shed")
