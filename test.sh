@@ -9,7 +9,14 @@ dotnet build tests/NordaZo.Tests/NordaZo.Tests.vbproj -nologo -v q || exit 1
 passed=0; failed=0; rc=0
 for t in tests/ZendeTro.Tests/bin/Debug/net48/ZendeTro.Tests.dll tests/NordaZo.Tests/bin/Debug/net48/NordaZo.Tests.dll; do
   d=$(dirname "$t"); n=$(basename "$t")
-  (cd "$d" && timeout 1500 xvfb-run -a -s "-screen 0 1280x1024x24" mono xunit.console.exe "$n" -noappdomain -parallel none -xml results.xml) || rc=1
+  rm -f "$d/results.xml"
+  (cd "$d" && exec timeout 1500 xvfb-run -a -s "-screen 0 1280x1024x24" mono xunit.console.exe "$n" -noappdomain -parallel none -xml results.xml) &
+  pid=$!
+  # The program under test may keep threads of its own running once the results are written.
+  while kill -0 $pid 2>/dev/null && ! grep -qs '</assemblies>' "$d/results.xml"; do sleep 2; done
+  for i in $(seq 30); do kill -0 $pid 2>/dev/null && sleep 1; done
+  pkill -f "xunit.console.exe $n" 2>/dev/null; wait $pid 2>/dev/null
+  grep -qs '</assemblies>' "$d/results.xml" || rc=1
   p=$(grep -o 'passed="[0-9]*"' "$d/results.xml" 2>/dev/null | head -1 | tr -dc 0-9); f=$(grep -o 'failed="[0-9]*"' "$d/results.xml" 2>/dev/null | head -1 | tr -dc 0-9)
   passed=$((passed + ${p:-0})); failed=$((failed + ${f:-1}))
 done

@@ -13,6 +13,7 @@ Public Class BiddingJobsTests
 
     Public Sub New(ByVal fixture As ProgramFixture)
         fx = fixture
+        fx.Reset()
     End Sub
 
     Private Shared Function Store(ByVal Items As String) As String

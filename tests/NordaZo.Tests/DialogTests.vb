@@ -10,10 +10,12 @@ Public Class DialogTests
 
     Public Sub New(ByVal fixture As ProgramFixture)
         fx = fixture
+        fx.Reset()
     End Sub
 
+    ' The last line with text: a blank line may follow from other work of the program.
     Private Function LastLogLine() As String
-        Return fx.Run(Function() fMain.lstLog.Items(fMain.lstLog.Items.Count - 1).SubItems(1).Text)
+        Return fx.Run(Function() fMain.lstLog.Items.Cast(Of ListViewItem).Last(Function(i) i.SubItems(1).Text <> "").SubItems(1).Text)
     End Function
 
     ' Starts work on the program's thread; the event is set when it ends.

@@ -13,6 +13,7 @@ Public Class InternetTests
 
     Public Sub New(ByVal fixture As ProgramFixture)
         fx = fixture
+        fx.Reset()
     End Sub
 
     ' Answers each connection with Answer(request line); returns the port.

@@ -10,6 +10,7 @@ Public Class MainWindowTests
 
     Public Sub New(ByVal Fixture As ProgramFixture)
         P = Fixture
+        P.Reset()
     End Sub
 
     ' The running program with no auctions.

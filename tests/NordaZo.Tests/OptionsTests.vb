@@ -8,6 +8,7 @@ Public Class OptionsTests
 
     Public Sub New(ByVal fixture As ProgramFixture)
         fx = fixture
+        fx.Reset()
     End Sub
 
     ' Opens Options as the program does (modal) on a page, and returns it once it shows.

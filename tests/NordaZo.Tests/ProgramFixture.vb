@@ -66,6 +66,20 @@ Public Class ProgramFixture
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Puts the running program's data back as a test found it after the start: no auctions, not
+    ''' busy, no confirmations.
+    ''' </summary>
+    Public Sub Reset()
+        Run(Sub()
+                NordaZoDataset.Tables("Auctions").Rows.Clear()
+                NordaZoDataset.Tables("Settings").Rows(0)("PromptMode") = False
+                BusyFlag = False
+                UpdatingAuctions = False
+                LoadGrid()
+            End Sub)
+    End Sub
+
     ''' <summary>Runs work on the program's UI thread and waits for it.</summary>
     Public Sub Run(ByVal work As Action)
         Globals.fMain.Invoke(work)

@@ -11,6 +11,7 @@ Public Class PropertiesTests
 
     Public Sub New(ByVal fixture As ProgramFixture)
         fx = fixture
+        fx.Reset()
     End Sub
 
     ' Two accounts, and the auctions put in the list as AddAuction stores those it is handed.

@@ -12,6 +12,7 @@ Public Class ReadingJobsTests
 
     Public Sub New(ByVal fixture As ProgramFixture)
         fx = fixture
+        fx.Reset()
     End Sub
 
     ' Writes a store for the stand-in: its accounts, the given items and bids, the maker's version and news.

@@ -13,6 +13,7 @@ Public Class RemainingJobsTests
 
     Public Sub New(ByVal fixture As ProgramFixture)
         fx = fixture
+        fx.Reset()
     End Sub
 
     ' restbuyer won three of restseller's items, and restseller has two more on sale.
@@ -56,6 +57,12 @@ Public Class RemainingJobsTests
 
     Private Function Field(ByVal Number As String, ByVal Name As String) As Object
         Return fx.Run(Function() If(SeekRecord("Auctions", "ItemNumber", Number) < 0, Nothing, NordaZoDataset.Tables("Auctions").Rows(SeekRecord("Auctions", "ItemNumber", Number))(Name)))
+    End Function
+
+    Private Shared Function Written(ByVal Name As String) As String
+        Using r As New StreamReader(New FileStream(Name, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
+            Return r.ReadToEnd()
+        End Using
     End Function
 
     Private Function LogText() As String
@@ -114,6 +121,7 @@ Public Class RemainingJobsTests
         Account()
         Dim standIn As Process = StartEbay(Store())
         Try
+            WaitFor(Function() True)
             fx.Post(Sub() fMain.IveWonToolStripMenuItem.PerformClick())
             ' The address is read when the item is added closed, or else at its final update.
             ChooseAccountUntil(Function() LogText().Contains("Searching for items you have won... complete.") AndAlso CStr(Field("150000000001", "SellerEmailAddress")) <> "")
@@ -153,6 +161,7 @@ Public Class RemainingJobsTests
                        AddAuction("150000000003", "", False, blank)
                    End Sub)
             SelectOnly("150000000002")
+            WaitFor(Function() True)
             fx.Post(Sub() fMain.mnuAuctionsPostFeedback.PerformClick())
             Dim d As cPostFeedback = fx.WaitForForm(Of cPostFeedback)()
             fx.Run(Sub() d.cmdOK.PerformClick())
@@ -203,8 +212,8 @@ Public Class RemainingJobsTests
         File.Delete(Base & "rest-export.htm")
         fx.Post(Sub() fMain.CurrentTabToolStripMenuItem1.PerformClick())
         Answer(Base & "rest-export.htm")
-        WaitFor(Function() File.Exists(Base & "rest-export.htm"))
-        Assert.Contains("<td bgcolor=""#FFFFFF""><font face=""Arial"" size=""2"">Lamp 150000000021</font></td>", File.ReadAllText(Base & "rest-export.htm"))
+        WaitFor(Function() File.Exists(Base & "rest-export.htm") AndAlso Written(Base & "rest-export.htm").TrimEnd.EndsWith("</html>"))
+        Assert.Contains("<td bgcolor=""#FFFFFF""><font face=""Arial"" size=""2"">Lamp 150000000021</font></td>", Written(Base & "rest-export.htm"))
         ' Printing hands print.htm to Windows' rundll32, which this machine lacks.
         Assert.ThrowsAny(Of Exception)(Sub() fx.Run(Sub() fMain.AllAuctionsToolStripMenuItem.PerformClick()))
         Assert.Contains("Lamp 150000000021", File.ReadAllText(Base & "print.htm"))
@@ -342,7 +351,10 @@ Public Class RemainingJobsTests
         End Using
         fx.Run(Sub()
                    Dim r As Rectangle = fMain.lstAuctions.Items.Cast(Of ListViewItem).First(Function(i) CStr(i.Tag) = "150000000071").Bounds
-                   GetType(Control).GetMethod("OnMouseMove", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(fMain.lstAuctions, {New MouseEventArgs(MouseButtons.None, 0, r.X + 5, r.Y + 2, 0)})
+                   Dim move = GetType(Control).GetMethod("OnMouseMove", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+                   For Each x As Integer In {fMain.lstAuctions.Columns(0).Width + 5, 5}
+                       move.Invoke(fMain.lstAuctions, {New MouseEventArgs(MouseButtons.None, 0, r.X + x, r.Y + 2, 0)})
+                   Next
                End Sub)
         Dim limit As Date = Now.AddSeconds(10)
         Do Until fx.Run(Function() Application.OpenForms.OfType(Of cPictureTooltip).Any(Function(p) p.Visible)) Or Now > limit

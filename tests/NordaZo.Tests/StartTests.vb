@@ -7,6 +7,7 @@ Public Class StartTests
 
     Public Sub New(ByVal fixture As ProgramFixture)
         fx = fixture
+        fx.Reset()
     End Sub
 
     <Fact>

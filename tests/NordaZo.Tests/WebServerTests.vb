@@ -11,6 +11,7 @@ Public Class WebServerTests
 
     Public Sub New(ByVal fixture As ProgramFixture)
         fx = fixture
+        fx.Reset()
     End Sub
 
     <Fact>
