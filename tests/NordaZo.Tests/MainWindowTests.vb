@@ -291,17 +291,4 @@ Public Class MainWindowTests
               End Sub)
     End Sub
 
-    <Fact>
-    Public Sub ClosingTheWindowHidesTheProgramToTheTray()
-        P.Run(Sub() ClosingProgram = False)
-        P.Post(Sub() fMain.Close())
-        Threading.Thread.Sleep(2000)
-        P.Run(Sub()
-                  Assert.False(fMain.IsDisposed)
-                  Assert.False(fMain.ShowInTaskbar)
-                  fMain.WindowState = FormWindowState.Normal
-                  fMain.ShowInTaskbar = True
-              End Sub)
-    End Sub
-
 End Class

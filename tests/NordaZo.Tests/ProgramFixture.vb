@@ -15,12 +15,13 @@ Public Class ProgramFixture
     Private ReadOnly started As New ManualResetEvent(False)
     Private startError As Exception
     Private evaluated As Boolean
+    Private ui As Thread
 
     Public Sub New()
         For Each name As String In {"NordaZo.xml", "running.tmp", "Log.txt"}
             If File.Exists(Folder & name) Then File.Delete(Folder & name)
         Next
-        Dim ui As New Thread(AddressOf UiMain)
+        ui = New Thread(AddressOf UiMain)
         ui.SetApartmentState(ApartmentState.STA)
         ui.IsBackground = True
         ui.Start()
@@ -82,11 +83,18 @@ Public Class ProgramFixture
 
     ''' <summary>Runs work on the program's UI thread and waits for it.</summary>
     Public Sub Run(ByVal work As Action)
-        Globals.fMain.Invoke(work)
+        Run(Function()
+                work()
+                Return True
+            End Function)
     End Sub
 
     Public Function Run(Of T)(ByVal work As Func(Of T)) As T
-        Return DirectCast(Globals.fMain.Invoke(work), T)
+        Dim result As IAsyncResult = Globals.fMain.BeginInvoke(work)
+        Do Until result.AsyncWaitHandle.WaitOne(1000)
+            If Not ui.IsAlive Then Throw New InvalidOperationException("the program's window has closed")
+        Loop
+        Return DirectCast(Globals.fMain.EndInvoke(result), T)
     End Function
 
     ''' <summary>Starts work on the UI thread without waiting, for work that opens a modal dialog.</summary>
