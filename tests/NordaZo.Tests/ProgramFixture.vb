@@ -90,6 +90,7 @@ Public Class ProgramFixture
     End Sub
 
     Public Function Run(Of T)(ByVal work As Func(Of T)) As T
+        If Not Globals.fMain.InvokeRequired Then Return work()
         Dim result As IAsyncResult = Globals.fMain.BeginInvoke(work)
         Do Until result.AsyncWaitHandle.WaitOne(1000)
             If Not ui.IsAlive Then Throw New InvalidOperationException("the program's window has closed")
