@@ -1,5 +1,6 @@
 #!/usr/bin/env bash
 # Builds everything (ZendeTro, the stand-ins in stubs/, NordaZo) and runs all tests under Mono and Xvfb.
+# NordaZo's tests run one class to a process: each class starts the program afresh, as a user would.
 set -uo pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
@@ -7,18 +8,27 @@ dotnet build stubs/EbayStandIn/EbayStandIn.vbproj -nologo -v q || exit 1
 dotnet build tests/ZendeTro.Tests/ZendeTro.Tests.csproj -nologo -v q || exit 1
 dotnet build tests/NordaZo.Tests/NordaZo.Tests.vbproj -nologo -v q || exit 1
 passed=0; failed=0; rc=0
-for t in tests/ZendeTro.Tests/bin/Debug/net48/ZendeTro.Tests.dll tests/NordaZo.Tests/bin/Debug/net48/NordaZo.Tests.dll; do
-  d=$(dirname "$t"); n=$(basename "$t")
-  rm -f "$d/results.xml"
-  (cd "$d" && exec timeout 1500 xvfb-run -a -s "-screen 0 1280x1024x24" mono xunit.console.exe "$n" -noappdomain -parallel none -xml results.xml) &
-  pid=$!
+
+# run DIR DLL XML [xunit options...]
+run() {
+  local d=$1 n=$2 x=$3; shift 3
+  rm -f "$d/$x"
+  (cd "$d" && exec timeout 1500 xvfb-run -a -s "-screen 0 1280x1024x24" mono xunit.console.exe "$n" -noappdomain -parallel none -xml "$x" "$@") &
+  local pid=$!
   # The program under test may keep threads of its own running once the results are written.
-  while kill -0 $pid 2>/dev/null && ! grep -qs '</assemblies>' "$d/results.xml"; do sleep 2; done
+  while kill -0 $pid 2>/dev/null && ! grep -qs '</assemblies>' "$d/$x"; do sleep 2; done
   for i in $(seq 30); do kill -0 $pid 2>/dev/null && sleep 1; done
   pkill -f "xunit.console.exe $n" 2>/dev/null; wait $pid 2>/dev/null
-  grep -qs '</assemblies>' "$d/results.xml" || rc=1
-  p=$(grep -o 'passed="[0-9]*"' "$d/results.xml" 2>/dev/null | head -1 | tr -dc 0-9); f=$(grep -o 'failed="[0-9]*"' "$d/results.xml" 2>/dev/null | head -1 | tr -dc 0-9)
+  grep -qs '</assemblies>' "$d/$x" || rc=1
+  local p f
+  p=$(grep -o 'passed="[0-9]*"' "$d/$x" 2>/dev/null | head -1 | tr -dc 0-9); f=$(grep -o 'failed="[0-9]*"' "$d/$x" 2>/dev/null | head -1 | tr -dc 0-9)
   passed=$((passed + ${p:-0})); failed=$((failed + ${f:-1}))
+}
+
+run tests/ZendeTro.Tests/bin/Debug/net48 ZendeTro.Tests.dll results.xml
+for c in tests/NordaZo.Tests/*Tests.vb; do
+  c=$(basename "$c" .vb)
+  run tests/NordaZo.Tests/bin/Debug/net48 NordaZo.Tests.dll "results-$c.xml" -class "NordaZo.Tests.$c"
 done
 echo "tests: $passed passed, $failed failed"
 [ "$rc" = 0 ] && [ "$failed" = 0 ] && [ "$passed" -gt 0 ]
