@@ -386,14 +386,10 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Posts one feedback comment, as cPostFeedback sets it, on each selected auction: to the high
-    ''' bidder where the user sold it, else to the seller.
+    ''' Posts feedback, as cPostFeedback sets it, on each selected auction.
     ''' </summary>
     Public Sub mnuAuctionsPostFeedback_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAuctionsPostFeedback.Click
         Dim i As Integer
-        Dim Row As Integer
-        Dim UserID As String
-        Dim Comment As String
 
         If BusyFlag = True Or lstAuctions.SelectedItems.Count = 0 Then
             Beep()
@@ -406,18 +402,24 @@ Partial Public Class frmMain
         If PostFeedback.Comment = "CANCEL" Then Exit Sub
 
         For i = 0 To lstAuctions.SelectedItems.Count - 1
-            Row = SeekRecord("Auctions", "ItemNumber", lstAuctions.SelectedItems(i).Tag)
-            If IsMyAccount(NordaZoDataset.Tables("Auctions").Rows(Row).Item("Seller")) Then
-                UserID = NordaZoDataset.Tables("Auctions").Rows(Row).Item("HighBidder")
-            Else
-                UserID = NordaZoDataset.Tables("Auctions").Rows(Row).Item("Seller")
-            End If
-            Comment = PostFeedback.Comment
-            If PostFeedback.UseRandom And NordaZoDataset.Tables("Comments").Rows.Count > 0 Then
-                Comment = NordaZoDataset.Tables("Comments").Rows(Int(Rnd() * NordaZoDataset.Tables("Comments").Rows.Count)).Item("Comment")
-            End If
-            Ebay.SubmitFeedback(UserID, lstAuctions.SelectedItems(i).Tag, Comment, PostFeedback.Type, PostFeedback.PostDSR)
+            PostFeedbackOn(lstAuctions.SelectedItems(i).Tag, PostFeedback)
         Next
+    End Sub
+
+    ''' <summary>
+    ''' Posts cPostFeedback's comment, or a random one from Comments, on one auction: to the high
+    ''' bidder where the user sold it, else to the seller. Auction Properties posts through it too.
+    ''' </summary>
+    Friend Sub PostFeedbackOn(ByVal ItemNumber As String, ByVal PostFeedback As cPostFeedback)
+        Dim Row As Integer = SeekRecord("Auctions", "ItemNumber", ItemNumber)
+        Dim UserID As String = NordaZoDataset.Tables("Auctions").Rows(Row).Item("Seller")
+        Dim Comment As String = PostFeedback.Comment
+
+        If IsMyAccount(UserID) Then UserID = NordaZoDataset.Tables("Auctions").Rows(Row).Item("HighBidder")
+        If PostFeedback.UseRandom And NordaZoDataset.Tables("Comments").Rows.Count > 0 Then
+            Comment = NordaZoDataset.Tables("Comments").Rows(Int(Rnd() * NordaZoDataset.Tables("Comments").Rows.Count)).Item("Comment")
+        End If
+        Ebay.SubmitFeedback(UserID, ItemNumber, Comment, PostFeedback.Type, PostFeedback.PostDSR)
     End Sub
 
     ''' <summary>

@@ -346,13 +346,7 @@ Partial Public Class frmProperties
         PostFeedback.ShowDialog()
         If PostFeedback.Comment = "CANCEL" Then Exit Sub
 
-        Dim UserID As String = Row()("Seller")
-        If IsMyAccount(UserID) Then UserID = Row()("HighBidder")
-        Dim Comment As String = PostFeedback.Comment
-        If PostFeedback.UseRandom And NordaZoDataset.Tables("Comments").Rows.Count > 0 Then
-            Comment = NordaZoDataset.Tables("Comments").Rows(Int(Rnd() * NordaZoDataset.Tables("Comments").Rows.Count)).Item("Comment")
-        End If
-        Ebay.SubmitFeedback(UserID, ItemNumber, Comment, PostFeedback.Type, PostFeedback.PostDSR)
+        fMain.PostFeedbackOn(ItemNumber, PostFeedback)
     End Sub
 
     Private Sub txtExpenses_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtExpensesQuantity.GotFocus, txtExpensesMyBid.GotFocus, txtExpensesShipping.GotFocus, txtExpensesInsurance.GotFocus, txtExpensesSalesTax.GotFocus
