@@ -49,7 +49,7 @@ Public Class cAddAuction 'Used for both add and edit. Controls may be hidden/reu
         For i As Integer = 0 To NordaZoDataset.Tables("Tabs").Rows.Count - 1
             Me.cboTab.Items.Add(NordaZoDataset.Tables("Tabs").Rows(i).Item("Name"))
         Next
-        Me.cboTab.SelectedIndex = Me.cboTab.FindStringExact(SelectedTab)
+        Me.cboTab.SelectedIndex = Me.cboTab.FindStringExact(NordaZoDataset.Tables("Settings").Rows(0).Item("DefaultTab"))
     End Sub
 
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click

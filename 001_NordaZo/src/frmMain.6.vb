@@ -720,10 +720,9 @@ Partial Public Class frmMain
         ' The name is built from year, month abbreviation, day and 12-hour time. Dots stand in for
         ' colons, which Windows file names cannot contain.
         File.FileName = Format(Now(), "yyyy MMM dd (hh.mm.ss tt)") & " NordaZo.xml"
-        File.ShowDialog()
-        ' This copies the database file as it is on disk, not the in-memory dataset. An empty
-        ' FileName means the dialog was cancelled.
-        If File.FileName <> "" Then FileCopy(AppDomain.CurrentDomain.BaseDirectory & "nordazo.xml", File.FileName)
+        ' This copies the database file as it is on disk, not the in-memory dataset, and only when
+        ' the dialog returns OK.
+        If File.ShowDialog() = System.Windows.Forms.DialogResult.OK Then FileCopy(AppDomain.CurrentDomain.BaseDirectory & "nordazo.xml", File.FileName)
 
     End Sub
 End Class

@@ -202,7 +202,7 @@ Partial Public Class frmMain
             If Parts(0).Trim <> "" And OnlyNumbers(Parts(0).Trim) Then
                 modNordaZo.AddAuction(Parts(0).Trim, SelectedTab, False, Auction)
                 Row = SeekRecord("Auctions", "ItemNumber", Parts(0).Trim)
-                If Row > -1 And UBound(Parts) > 0 Then
+                If Row > -1 And UBound(Parts) > 0 AndAlso IsNumeric(Parts(1).Trim) Then
                     NordaZoDataset.Tables("Auctions").Rows(Row).Item("MyBidAmount") = Parts(1).Trim
                     NordaZoDataset.Tables("Auctions").Rows(Row).Item("BidOnItem") = True
                 End If

@@ -325,7 +325,7 @@ Partial Public Class frmProperties
     End Sub
 
     Private Sub cmdEmailSeller_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdEmailSeller.Click
-        RunProgram("mailto:" & txtSellerEmailAddress.Text & "?subject=eBay item #" & ItemNumber)
+        RunProgram("mailto:" & txtSellerEmailAddress.Text & "?subject=" & Uri.EscapeDataString("eBay item #" & ItemNumber))
     End Sub
 
     Private Sub txtPurchaseTrackingNumber_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtPurchaseTrackingNumber.TextChanged

@@ -38,6 +38,10 @@ Partial Public Class frmSettings
             cboCellularProvider.Items.Add(Provider.Name)
         Next
         cboCellularProvider.Items.Add("(Custom)")
+        lstBlacklist.Columns.Add("User ID", 120, System.Windows.Forms.HorizontalAlignment.Left)
+        lstBlacklist.Columns.Add("Reason", 200, System.Windows.Forms.HorizontalAlignment.Left)
+        lstSoundsProgramEvents.Columns.Add("icon", 24, System.Windows.Forms.HorizontalAlignment.Left)
+        lstSoundsProgramEvents.Columns.Add("text", 280, System.Windows.Forms.HorizontalAlignment.Left)
         For i = 0 To NordaZoDataset.Tables("Comments").Rows.Count - 1
             lstComments.Items.Add(NordaZoDataset.Tables("Comments").Rows(i)("Comment"))
         Next

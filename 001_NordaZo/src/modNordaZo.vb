@@ -1318,9 +1318,7 @@ Module modNordaZo
         tSaveFileDialog.FileName = tSearchString
         tSaveFileDialog.Filter = "HTML Files (*.htm;*.html)|*.htm;*.html|CSV (Comma delimited) (*.csv)|*.csv"
         tSaveFileDialog.InitialDirectory = AppDomain.CurrentDomain.BaseDirectory
-        tSaveFileDialog.ShowDialog()
-
-        If tSaveFileDialog.FileName = "" Then Exit Sub
+        If tSaveFileDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
 
 
         If InStr(tSaveFileDialog.FileName.ToLower, ".htm") > 0 Or InStr(tSaveFileDialog.FileName.ToLower, ".html") > 0 Then

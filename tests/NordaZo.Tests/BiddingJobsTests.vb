@@ -268,12 +268,19 @@ Public Class BiddingJobsTests
     End Sub
 
     <Fact>
-    Public Sub OptionsListsTheSoundSchemesInTheSoundsFolder()
+    Public Sub OptionsListsTheSoundSchemesInTheSoundsFolderAndTheirEvents()
         Directory.CreateDirectory(Base & "Sounds/Bid Beeps")
+        File.WriteAllText(Base & "Sounds/Bid Beeps/scheme.xml", "<Scheme><Sound><Name>A bid has been placed</Name><Location /></Sound></Scheme>")
         fx.Run(Sub() fMain.OptionsToolStripMenuItem.PerformClick())
         Dim f As frmSettings = fx.WaitForForm(Of frmSettings)()
         Try
             Assert.Contains("Bid Beeps", fx.Run(Function() f.cboSoundsScheme.Items.Cast(Of String).ToList()))
+            fx.Run(Sub()
+                       f.cboSoundsScheme.SelectedItem = "Bid Beeps"
+                       ' The first column holds the sound's icon, the second the event's name.
+                       Assert.Equal(2, f.lstSoundsProgramEvents.Columns.Count)
+                       Assert.Equal("A bid has been placed", f.lstSoundsProgramEvents.Items(0).SubItems(1).Text)
+                   End Sub)
         Finally
             fx.Run(Sub() f.cmdCancel.PerformClick())
         End Try

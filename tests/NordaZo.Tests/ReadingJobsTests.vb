@@ -112,12 +112,18 @@ Public Class ReadingJobsTests
     End Sub
 
     <Fact>
-    Public Sub AddDialogPutsTheItemInTheGridAndSavesItsPicture()
+    Public Sub AddDialogPutsTheItemInTheDefaultTabAndSavesItsPicture()
         Dim standIn As Process = StartEbay(Store(Item("120000000001", "Copper kettle", 7200)))
         Try
+            fx.Run(Sub()
+                       If SeekRecord("Tabs", "Name", "Kitchen") = -1 Then NordaZoDataset.Tables("Tabs").Rows.Add("Kitchen", "Kitchen", "Auction Ends", SortOrder.Ascending)
+                       NordaZoDataset.Tables("Settings").Rows(0)("DefaultTab") = "Kitchen"
+                       ShowTabs()
+                   End Sub)
             fx.Post(Sub() fMain.AddAnAuctionToolStripMenuItem.PerformClick())
             Dim d As cAddAuction = fx.WaitForForm(Of cAddAuction)()
             fx.Run(Sub()
+                       Assert.Equal("Kitchen", d.cboTab.Text)
                        d.txtItemNumber.Text = "120000000001"
                        d.chkShowProperties.Checked = False
                        d.cmdOK.PerformClick()
@@ -126,6 +132,8 @@ Public Class ReadingJobsTests
         Finally
             standIn.Kill()
         End Try
+        Assert.Equal("Kitchen", Field("120000000001", "Tab"))
+        fx.Run(Sub() fMain.Tabs.SelectedIndex = fMain.Tabs.TabPages.Cast(Of TabPage).ToList.FindIndex(Function(t) t.Text.Trim = "Kitchen"))
         Assert.Equal("readseller", Field("120000000001", "Seller"))
         Assert.Equal("US $6.00", Field("120000000001", "Shipping"))
         Assert.Equal("0", Field("120000000001", "NumberOfBids"))
@@ -133,6 +141,7 @@ Public Class ReadingJobsTests
         Assert.Contains("|US $5.00|", GridText("120000000001"))
         WaitFor(Function() Text.RegularExpressions.Regex.IsMatch(GridText("120000000001"), "\|0d (1h 59|2h 0)m$"))
         Assert.True(File.Exists(Base & "Auctions/120000000001.jpg"))
+        fx.Run(Sub() fMain.Tabs.SelectedIndex = 0)
     End Sub
 
     <Fact>

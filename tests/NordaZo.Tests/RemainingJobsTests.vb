@@ -291,6 +291,8 @@ Public Class RemainingJobsTests
         Dim f As frmSettings = fx.WaitForForm(Of frmSettings)()
         fx.Run(Sub()
                    f.treeOptions.SelectedNode = f.treeOptions.Nodes("Blacklist")
+                   Assert.Equal({"User ID", "Reason"}, f.lstBlacklist.Columns.Cast(Of ColumnHeader).Select(Function(c) c.Text))
+                   Assert.Equal("never shipped", f.lstBlacklist.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "sharpdealer").SubItems(1).Text)
                    f.lstBlacklist.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "sharpdealer").Selected = True
                    f.cmdBlacklistRemove.PerformClick()
                    f.cmdOK.PerformClick()
