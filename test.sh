@@ -9,16 +9,25 @@ dotnet build tests/ZendeTro.Tests/ZendeTro.Tests.csproj -nologo -v q || exit 1
 dotnet build tests/NordaZo.Tests/NordaZo.Tests.vbproj -nologo -v q || exit 1
 passed=0; failed=0; rc=0
 
+# One X server for the whole run, on a display Xvfb finds free; it names the display once it answers.
+dfile=$(mktemp)
+Xvfb -displayfd 3 -screen 0 1280x1024x24 -nolisten tcp 3>"$dfile" 2>/dev/null &
+xvfb=$!
+trap 'kill $xvfb 2>/dev/null; rm -f "$dfile"' EXIT
+until [ -s "$dfile" ]; do kill -0 $xvfb 2>/dev/null || { echo "Xvfb did not start"; exit 1; }; sleep 0.2; done
+export DISPLAY=:$(head -1 "$dfile")
+
 # run DIR DLL XML [xunit options...]
 run() {
   local d=$1 n=$2 x=$3; shift 3
   rm -f "$d/$x"
-  (cd "$d" && exec timeout 1500 xvfb-run -a -s "-screen 0 1280x1024x24" mono xunit.console.exe "$n" -noappdomain -parallel none -xml "$x" "$@") &
+  (cd "$d" && exec timeout 1500 mono xunit.console.exe "$n" -noappdomain -parallel none -xml "$x" "$@") &
   local pid=$!
   # The program under test may keep threads of its own running once the results are written.
   while kill -0 $pid 2>/dev/null && ! grep -qs '</assemblies>' "$d/$x"; do sleep 2; done
   for i in $(seq 30); do kill -0 $pid 2>/dev/null && sleep 1; done
-  pkill -f "xunit.console.exe $n" 2>/dev/null; wait $pid 2>/dev/null
+  # timeout leads a process group of its own: the runner ends with it.
+  kill -- -$pid 2>/dev/null; wait $pid 2>/dev/null
   grep -qs '</assemblies>' "$d/$x" || rc=1
   local p f
   p=$(grep -o 'passed="[0-9]*"' "$d/$x" 2>/dev/null | head -1 | tr -dc 0-9); f=$(grep -o 'failed="[0-9]*"' "$d/$x" 2>/dev/null | head -1 | tr -dc 0-9)
