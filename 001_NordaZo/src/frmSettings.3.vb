@@ -41,7 +41,7 @@ Partial Public Class frmSettings
         lstBlacklist.Columns.Add("User ID", 120, System.Windows.Forms.HorizontalAlignment.Left)
         lstBlacklist.Columns.Add("Reason", 200, System.Windows.Forms.HorizontalAlignment.Left)
         lstSoundsProgramEvents.Columns.Add("icon", 24, System.Windows.Forms.HorizontalAlignment.Left)
-        lstSoundsProgramEvents.Columns.Add("text", 280, System.Windows.Forms.HorizontalAlignment.Left)
+        lstSoundsProgramEvents.Columns.Add("text", 260, System.Windows.Forms.HorizontalAlignment.Left)
         For i = 0 To NordaZoDataset.Tables("Comments").Rows.Count - 1
             lstComments.Items.Add(NordaZoDataset.Tables("Comments").Rows(i)("Comment"))
         Next
