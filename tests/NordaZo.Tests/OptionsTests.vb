@@ -60,6 +60,11 @@ Public Class OptionsTests
         Dim tabs As Integer = fx.Run(Function() NordaZoDataset.Tables("Tabs").Rows.Count)
         fx.Post(Sub() f.cmdAddTab.PerformClick())
         Answer("Garden")
+        ' The tab is added once the input box's own message loop has ended.
+        Dim limit As Date = Now.AddSeconds(10)
+        Do Until fx.Run(Function() NordaZoDataset.Tables("Tabs").Rows.Count) = tabs + 1 OrElse Now > limit
+            Thread.Sleep(100)
+        Loop
         Assert.Equal(tabs + 1, fx.Run(Function() NordaZoDataset.Tables("Tabs").Rows.Count))
         fx.Run(Sub() f.cmdCancel.PerformClick())
         Assert.Equal(tabs, fx.Run(Function() NordaZoDataset.Tables("Tabs").Rows.Count))
