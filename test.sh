@@ -10,8 +10,9 @@ dotnet build tests/NordaZo.Tests/NordaZo.Tests.vbproj -nologo -v q || exit 1
 passed=0; failed=0; rc=0
 
 # One X server for the whole run, on a display Xvfb finds free; it names the display once it answers.
+# -noreset: without it the server resets each time the last client leaves, and a class starting then can't connect.
 dfile=$(mktemp)
-Xvfb -displayfd 3 -screen 0 1280x1024x24 -nolisten tcp 3>"$dfile" 2>/dev/null &
+Xvfb -displayfd 3 -screen 0 1280x1024x24 -nolisten tcp -noreset 3>"$dfile" 2>/dev/null &
 xvfb=$!
 trap 'kill $xvfb 2>/dev/null; rm -f "$dfile"' EXIT
 until [ -s "$dfile" ]; do kill -0 $xvfb 2>/dev/null || { echo "Xvfb did not start"; exit 1; }; sleep 0.2; done
