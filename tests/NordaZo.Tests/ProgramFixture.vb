@@ -63,7 +63,7 @@ Public Class ProgramFixture
             Application.Run(main)
         Catch ex As Exception
             ' On Mono an error in a timer's Tick leaves Application.Run; after the start it is written out.
-            If started.WaitOne(0) Then Console.Error.WriteLine("NordaZo UI thread ended: " & ex.ToString)
+            If started.WaitOne(0) AndAlso Not TypeOf ex Is ThreadAbortException Then Console.Error.WriteLine("NordaZo UI thread ended: " & ex.ToString)
             startError = ex
             started.Set()
         End Try
