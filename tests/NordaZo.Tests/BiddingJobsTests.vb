@@ -101,26 +101,14 @@ Public Class BiddingJobsTests
         Return fx.Run(Function() NordaZoDataset.Tables("Auctions").Rows(SeekRecord("Auctions", "ItemNumber", Number))(Name))
     End Function
 
-    Private Function LogText() As String
-        Return fx.Run(Function() String.Join(vbLf, fMain.lstLog.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text)))
-    End Function
-
-    Private Sub WaitFor(ByVal Condition As Func(Of Boolean), Optional ByVal Seconds As Integer = 30)
-        Dim limit As Date = Now.AddSeconds(Seconds)
-        Do Until fx.Run(Function() Condition() And Not BusyFlag)
-            If Now > limit Then Throw New TimeoutException()
-            Thread.Sleep(200)
-        Loop
-    End Sub
-
     ' Presses the button of the next message box (MsgBox).
     Private Sub Press(ByVal Button As String)
-        WaitFor(Function()
-                    Dim f As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(o) o.Visible And o.GetType.Name = "MessageBoxForm")
-                    If f Is Nothing Then Return False
-                    f.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = Button).PerformClick()
-                    Return True
-                End Function)
+        fx.WaitFor(Function()
+                       Dim f As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(o) o.Visible And o.GetType.Name = "MessageBoxForm")
+                       If f Is Nothing Then Return False
+                       f.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = Button).PerformClick()
+                       Return True
+                   End Function)
     End Sub
 
     Private Function Colour(ByVal Number As String) As Integer
@@ -150,14 +138,14 @@ Public Class BiddingJobsTests
                            f.cmdOK.PerformClick()
                        End Sub)
             Next
-            WaitFor(Function() Field("150000000001", "FinalUpdate") And mail.ToString.Contains("You have won"), 60)
+            fx.WaitFor(Function() Field("150000000001", "FinalUpdate") And mail.ToString.Contains("You have won"), 60)
         Finally
             standIn.Kill()
             smtp.Kill()
         End Try
 
-        Assert.Contains("You have been outbid at US $26.00 on auction #150000000002 ""Wall clock""", LogText())
-        Assert.Contains("You are high bidder at US $10.00 on auction #150000000001 ""Copper kettle""", LogText())
+        Assert.Contains("You have been outbid at US $26.00 on auction #150000000002 ""Wall clock""", fx.LogText())
+        Assert.Contains("You are high bidder at US $10.00 on auction #150000000001 ""Copper kettle""", fx.LogText())
         Assert.Equal("You are the high bidder at US $10.00 on auction #150000000001 ""Copper kettle""", fx.Run(Function() fMain.DesktopPopup.Text))
         Assert.Equal("bidbuyer", Field("150000000001", "HighBidder"))
         Assert.Equal(CInt(NordaZoDataset.Tables("Settings").Rows(0)("GridTextColorWon")), Colour("150000000001"))
@@ -187,11 +175,11 @@ Public Class BiddingJobsTests
                        c.cboAccounts.SelectedItem = "bidother"
                        c.cmdOK.PerformClick()
                    End Sub)
-            WaitFor(Function() Field("150000000003", "HighBidder") = "bidother")
+            fx.WaitFor(Function() Field("150000000003", "HighBidder") = "bidother")
         Finally
             standIn.Kill()
         End Try
-        Assert.Contains("You are high bidder at US $8.00 on auction #150000000003 ""Pocket knife""", LogText())
+        Assert.Contains("You are high bidder at US $8.00 on auction #150000000003 ""Pocket knife""", fx.LogText())
     End Sub
 
     <Fact>
@@ -205,16 +193,16 @@ Public Class BiddingJobsTests
                        f.txtMyBidAmount.Text = "7.00"
                        f.cmdVerifyBid.PerformClick()
                    End Sub)
-            Assert.Contains("Verifying bid on auction #150000000004 ""Brass bell""... ok.", LogText())
+            Assert.Contains("Verifying bid on auction #150000000004 ""Brass bell""... ok.", fx.LogText())
             Assert.Equal("0", Field("150000000004", "NumberOfBids"))
             fx.Post(Sub() f.cmdPlaceBidNow.PerformClick())
             Press("Yes")
-            WaitFor(Function() Field("150000000004", "HighBidder") = "bidbuyer")
+            fx.WaitFor(Function() Field("150000000004", "HighBidder") = "bidbuyer")
             fx.Run(Sub() f.cmdOK.PerformClick())
         Finally
             standIn.Kill()
         End Try
-        Assert.Contains("You are high bidder at US $5.00 on auction #150000000004 ""Brass bell""", LogText())
+        Assert.Contains("You are high bidder at US $5.00 on auction #150000000004 ""Brass bell""", fx.LogText())
     End Sub
 
     <Fact>
@@ -225,7 +213,7 @@ Public Class BiddingJobsTests
             Add("150000000005")
             Dim f As frmProperties = Open("150000000005")
             fx.Post(Sub() f.cmdBuyItNow.PerformClick())
-            WaitFor(Function() LogText().Contains("Submitting Buy it Now bid for auction #150000000005... "))
+            fx.WaitFor(Function() fx.LogText().Contains("Submitting Buy it Now bid for auction #150000000005... "))
             fx.Run(Sub()
                        f.Tabs.SelectedIndex = 0
                        f.cmdUpdate.PerformClick()
@@ -234,7 +222,7 @@ Public Class BiddingJobsTests
         Finally
             standIn.Kill()
         End Try
-        Assert.Contains("Submitting Buy it Now bid for auction #150000000005... ok.", LogText())
+        Assert.Contains("Submitting Buy it Now bid for auction #150000000005... ok.", fx.LogText())
         Assert.Equal("bidbuyer", Field("150000000005", "HighBidder"))
         Assert.Equal("US $15.00", Field("150000000005", "BuyItNowPrice"))
         Assert.True(DateDiff(DateInterval.Second, Now, Field("150000000005", "Closes")) < 1)
@@ -258,7 +246,7 @@ Public Class BiddingJobsTests
                     End Sub)
             Press("OK")
             fx.Run(Sub() f.cmdOK.PerformClick())
-            WaitFor(Function() mail.ToString.Contains("Subject: Test message from NordaZo"))
+            fx.WaitFor(Function() mail.ToString.Contains("Subject: Test message from NordaZo"))
         Finally
             smtp.Kill()
         End Try

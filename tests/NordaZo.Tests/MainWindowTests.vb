@@ -66,10 +66,6 @@ Public Class MainWindowTests
         Loop
     End Sub
 
-    Private Shared Function LogText() As String
-        Return String.Join(vbLf, fMain.lstLog.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text))
-    End Function
-
     <Fact>
     Public Sub NumberTypedInTheToolbarAndEnterAddsTheAuction()
         P.Run(Sub()
@@ -104,7 +100,7 @@ Public Class MainWindowTests
                   Dim tDrop As New DragEventArgs(tData, 0, 10, 10, DragDropEffects.Copy, DragDropEffects.Copy)
                   GetType(Control).GetMethod("OnDragDrop", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(fMain.lstAuctions, {tDrop})
                   ' Listed already, so AddAuction stops before asking eBay.
-                  Assert.Contains("Adding auction #120429689933 to", LogText())
+                  Assert.Contains("Adding auction #120429689933 to", P.LogText())
               End Sub)
     End Sub
 

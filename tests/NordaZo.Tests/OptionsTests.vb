@@ -61,10 +61,7 @@ Public Class OptionsTests
         fx.Post(Sub() f.cmdAddTab.PerformClick())
         Answer("Garden")
         ' The tab is added once the input box's own message loop has ended.
-        Dim limit As Date = Now.AddSeconds(10)
-        Do Until fx.Run(Function() NordaZoDataset.Tables("Tabs").Rows.Count) = tabs + 1 OrElse Now > limit
-            Thread.Sleep(100)
-        Loop
+        fx.WaitFor(Function() NordaZoDataset.Tables("Tabs").Rows.Count = tabs + 1, 10, False)
         Assert.Equal(tabs + 1, fx.Run(Function() NordaZoDataset.Tables("Tabs").Rows.Count))
         fx.Run(Sub() f.cmdCancel.PerformClick())
         Assert.Equal(tabs, fx.Run(Function() NordaZoDataset.Tables("Tabs").Rows.Count))

@@ -105,6 +105,20 @@ Public Class ProgramFixture
         Globals.fMain.BeginInvoke(work)
     End Sub
 
+    ''' <summary>The main window's log, one line to a log line.</summary>
+    Public Function LogText() As String
+        Return Run(Function() String.Join(vbLf, Globals.fMain.lstLog.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text)))
+    End Function
+
+    ''' <summary>Waits until Condition holds on the program's thread and, when Idle, nothing is busy.</summary>
+    Public Sub WaitFor(ByVal Condition As Func(Of Boolean), Optional ByVal Seconds As Integer = 30, Optional ByVal Idle As Boolean = True)
+        Dim limit As Date = Now.AddSeconds(Seconds)
+        Do Until Run(Function() Condition() AndAlso Not (Idle And BusyFlag))
+            If Now > limit Then Throw New TimeoutException()
+            Thread.Sleep(100)
+        Loop
+    End Sub
+
     ''' <summary>Waits until an open form of type TForm shows, and returns it.</summary>
     Public Function WaitForForm(Of TForm As Form)(Optional ByVal seconds As Integer = 20) As TForm
         Dim found As TForm = Nothing

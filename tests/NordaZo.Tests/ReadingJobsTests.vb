@@ -27,10 +27,6 @@ Public Class ReadingJobsTests
                If(BidAt < 0, "", "<bid item=""" & Number & """ bidder=""readrival"" max=""8.00"" at=""" & BidAt & """ />")
     End Function
 
-    Private Function LogText() As String
-        Return fx.Run(Function() String.Join(vbLf, fMain.lstLog.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text)))
-    End Function
-
     Private Function Field(ByVal Number As String, ByVal Name As String) As String
         Return fx.Run(Function()
                           Dim r As Integer = SeekRecord("Auctions", "ItemNumber", Number)
@@ -42,28 +38,19 @@ Public Class ReadingJobsTests
         Return fx.Run(Function() String.Join("|", fMain.lstAuctions.Items.Cast(Of ListViewItem).First(Function(i) CStr(i.Tag) = Number).SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text)))
     End Function
 
-    ' Waits until the condition holds on the program's thread and nothing is busy.
-    Private Sub WaitFor(ByVal Condition As Func(Of Boolean), Optional ByVal Seconds As Integer = 30, Optional ByVal Idle As Boolean = True)
-        Dim limit As Date = Now.AddSeconds(Seconds)
-        Do Until fx.Run(Function() Condition() AndAlso Not (Idle And BusyFlag))
-            If Now > limit Then Throw New TimeoutException()
-            Thread.Sleep(100)
-        Loop
-    End Sub
-
     ' Plays the user on the next input box: types the text and presses OK.
     Private Sub Answer(ByVal Text As String)
-        WaitFor(Function()
-                    For Each f As Form In Application.OpenForms
-                        Dim box = f.Controls.OfType(Of TextBox).FirstOrDefault
-                        Dim ok = f.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "OK")
-                        If Not f.Visible OrElse TypeOf f Is frmSettings OrElse box Is Nothing OrElse ok Is Nothing Then Continue For
-                        box.Text = Text
-                        ok.PerformClick()
-                        Return True
-                    Next
-                    Return False
-                End Function, , False)
+        fx.WaitFor(Function()
+                       For Each f As Form In Application.OpenForms
+                           Dim box = f.Controls.OfType(Of TextBox).FirstOrDefault
+                           Dim ok = f.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "OK")
+                           If Not f.Visible OrElse TypeOf f Is frmSettings OrElse box Is Nothing OrElse ok Is Nothing Then Continue For
+                           box.Text = Text
+                           ok.PerformClick()
+                           Return True
+                       Next
+                       Return False
+                   End Function, , False)
     End Sub
 
     ' Waits for a message box (MsgBox) and closes it; returns its caption.
@@ -95,8 +82,8 @@ Public Class ReadingJobsTests
             fx.Post(Sub() f.cmdAccountAdd.PerformClick())
             Answer("readseller") : Answer("wrongpass")
             Assert.Equal("Test Account", CloseMessageBox())
-            Assert.Contains("Signing ""readbuyer"" into eBay... ok.", LogText())
-            Assert.Contains("Signing ""readseller"" into eBay... failed.", LogText())
+            Assert.Contains("Signing ""readbuyer"" into eBay... ok.", fx.LogText())
+            Assert.Contains("Signing ""readseller"" into eBay... failed.", fx.LogText())
             Assert.True(File.Exists(Base & "Cookies/readbuyer/ebay_com.xml"))
             fx.Run(Sub()
                        f.lsteBayAccounts.SelectedItem = "readseller"
@@ -128,7 +115,7 @@ Public Class ReadingJobsTests
                        d.chkShowProperties.Checked = False
                        d.cmdOK.PerformClick()
                    End Sub)
-            WaitFor(Function() SeekRecord("Auctions", "ItemNumber", "120000000001") > -1)
+            fx.WaitFor(Function() SeekRecord("Auctions", "ItemNumber", "120000000001") > -1)
         Finally
             standIn.Kill()
         End Try
@@ -139,7 +126,7 @@ Public Class ReadingJobsTests
         Assert.Equal("0", Field("120000000001", "NumberOfBids"))
         Assert.Contains("|Copper kettle|", GridText("120000000001"))
         Assert.Contains("|US $5.00|", GridText("120000000001"))
-        WaitFor(Function() Text.RegularExpressions.Regex.IsMatch(GridText("120000000001"), "\|0d (1h 59|2h 0)m$"))
+        fx.WaitFor(Function() Text.RegularExpressions.Regex.IsMatch(GridText("120000000001"), "\|0d (1h 59|2h 0)m$"))
         Assert.True(File.Exists(Base & "Auctions/120000000001.jpg"))
         fx.Run(Sub() fMain.Tabs.SelectedIndex = 0)
     End Sub
@@ -153,7 +140,7 @@ Public Class ReadingJobsTests
                        Clipboard.SetText("http://www.ebay.com/itm/Copper-lamp-/120000000002?pt=LH_DefaultDomain_0")
                        fMain.tmrAuctionGrabber.Enabled = True
                    End Sub)
-            WaitFor(Function() SeekRecord("Auctions", "ItemNumber", "120000000002") > -1)
+            fx.WaitFor(Function() SeekRecord("Auctions", "ItemNumber", "120000000002") > -1)
         Finally
             standIn.Kill()
         End Try
@@ -172,7 +159,7 @@ Public Class ReadingJobsTests
         Finally
             standIn.Kill()
         End Try
-        Assert.Contains("This auction has been removed by eBay or is no longer available.", LogText())
+        Assert.Contains("This auction has been removed by eBay or is no longer available.", fx.LogText())
         Assert.Null(Field("129999999999", "Title"))
     End Sub
 
@@ -191,7 +178,7 @@ Public Class ReadingJobsTests
         End Try
         Assert.Equal("1", Field("120000000011", "NumberOfBids"))
         Assert.Contains("|readrival|", GridText("120000000011"))
-        Assert.Contains("Auction #120000000011 has received 1 bid and is currently at US $5.00.", LogText())
+        Assert.Contains("Auction #120000000011 has received 1 bid and is currently at US $5.00.", fx.LogText())
     End Sub
 
     <Fact>
@@ -233,8 +220,8 @@ Public Class ReadingJobsTests
         Finally
             standIn.Kill()
         End Try
-        Assert.Contains("Updating auction #120000000013 ""Oak stool""... complete.", LogText())
-        Assert.Contains("Updating auction #120000000014 ""Pine stool""... complete.", LogText())
+        Assert.Contains("Updating auction #120000000013 ""Oak stool""... complete.", fx.LogText())
+        Assert.Contains("Updating auction #120000000014 ""Pine stool""... complete.", fx.LogText())
     End Sub
 
     <Fact>
@@ -248,7 +235,7 @@ Public Class ReadingJobsTests
                        NordaZoDataset.Tables("Settings").Rows(0)("UpdateInterval") = "5 minutes"
                        fMain.tmrAutomaticUpdates.Interval = 200
                    End Sub)
-            WaitFor(Function() Field("120000000015", "NumberOfBids") = "1", 60)
+            fx.WaitFor(Function() Field("120000000015", "NumberOfBids") = "1", 60)
         Finally
             fx.Run(Sub()
                        fMain.tmrAutomaticUpdates.Interval = 60000
@@ -272,7 +259,7 @@ Public Class ReadingJobsTests
             standIn.Kill()
         End Try
         Assert.Equal(summer, Ebay.eBayDaylightSavingsTime)
-        Assert.Contains("NordaZo was unable to connect to the time server.", LogText())
+        Assert.Contains("NordaZo was unable to connect to the time server.", fx.LogText())
     End Sub
 
     <Fact>
@@ -311,7 +298,7 @@ Public Class ReadingJobsTests
         Finally
             standIn.Kill()
         End Try
-        WaitFor(Function() True) ' the news check leaves the program idle again
+        fx.WaitFor(Function() True) ' the news check leaves the program idle again
     End Sub
 
 End Class

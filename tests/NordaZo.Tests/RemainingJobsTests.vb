@@ -65,19 +65,6 @@ Public Class RemainingJobsTests
         End Using
     End Function
 
-    Private Function LogText() As String
-        Return fx.Run(Function() String.Join(vbLf, fMain.lstLog.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text)))
-    End Function
-
-    ' Waits until Condition holds on the program's thread while nothing is busy.
-    Private Sub WaitFor(ByVal Condition As Func(Of Boolean), Optional ByVal Seconds As Integer = 40)
-        Dim limit As Date = Now.AddSeconds(Seconds)
-        Do Until fx.Run(Function() Condition() AndAlso Not BusyFlag)
-            If Now > limit Then Throw New TimeoutException()
-            Thread.Sleep(100)
-        Loop
-    End Sub
-
     Private ReadOnly answered As New List(Of Form)
 
     ' Plays the user on the next open form with a text box (an input box, a file dialog): types Text, presses OK/Open/Save.
@@ -121,10 +108,10 @@ Public Class RemainingJobsTests
         Account()
         Dim standIn As Process = StartEbay(Store())
         Try
-            WaitFor(Function() True)
+            fx.WaitFor(Function() True, 40)
             fx.Post(Sub() fMain.IveWonToolStripMenuItem.PerformClick())
             ' The address is read when the item is added closed, or else at its final update.
-            ChooseAccountUntil(Function() LogText().Contains("Searching for items you have won... complete.") AndAlso CStr(Field("150000000001", "SellerEmailAddress")) <> "")
+            ChooseAccountUntil(Function() fx.LogText().Contains("Searching for items you have won... complete.") AndAlso CStr(Field("150000000001", "SellerEmailAddress")) <> "")
         Finally
             standIn.Kill()
         End Try
@@ -143,7 +130,7 @@ Public Class RemainingJobsTests
                         d.txtSeller.Text = "restseller"
                         d.cmdOK.PerformClick()
                     End Sub)
-            WaitFor(Function() LogText().Contains("Searching for items offered by restseller... complete.") AndAlso SeekRecord("Auctions", "ItemNumber", "150000000012") > -1)
+            fx.WaitFor(Function() fx.LogText().Contains("Searching for items offered by restseller... complete.") AndAlso SeekRecord("Auctions", "ItemNumber", "150000000012") > -1, 40)
         Finally
             standIn.Kill()
         End Try
@@ -161,11 +148,11 @@ Public Class RemainingJobsTests
                        AddAuction("150000000003", "", False, blank)
                    End Sub)
             SelectOnly("150000000002")
-            WaitFor(Function() True)
+            fx.WaitFor(Function() True, 40)
             fx.Post(Sub() fMain.mnuAuctionsPostFeedback.PerformClick())
             Dim d As cPostFeedback = fx.WaitForForm(Of cPostFeedback)()
             fx.Run(Sub() d.cmdOK.PerformClick())
-            WaitFor(Function() LogText().Contains("Posting feedback for ""restseller"" on auction #150000000002 ""Won box 2""... ok."))
+            fx.WaitFor(Function() fx.LogText().Contains("Posting feedback for ""restseller"" on auction #150000000002 ""Won box 2""... ok."), 40)
             fx.Post(Sub() ShowProperties("150000000003"))
             Dim p As frmProperties = fx.WaitForForm(Of frmProperties)()
             Try
@@ -181,7 +168,7 @@ Public Class RemainingJobsTests
                            d.cboComments.Text = "Quick and well packed"
                            d.cmdOK.PerformClick()
                        End Sub)
-                WaitFor(Function() LogText().Contains("Posting feedback for ""restseller"" on auction #150000000003 ""Won box 3""... ok."))
+                fx.WaitFor(Function() fx.LogText().Contains("Posting feedback for ""restseller"" on auction #150000000003 ""Won box 3""... ok."), 40)
             Finally
                 fx.Run(Sub() p.Close())
             End Try
@@ -202,7 +189,7 @@ Public Class RemainingJobsTests
                 standIn.Kill()
             End Try
         Next
-        Assert.Contains("""restbuyer"" has received 2 positive feedback comments and 1 negative feedback comment, for a total score of 11.", LogText())
+        Assert.Contains("""restbuyer"" has received 2 positive feedback comments and 1 negative feedback comment, for a total score of 11.", fx.LogText())
     End Sub
 
     <Fact>
@@ -212,7 +199,7 @@ Public Class RemainingJobsTests
         File.Delete(Base & "rest-export.htm")
         fx.Post(Sub() fMain.CurrentTabToolStripMenuItem1.PerformClick())
         Answer(Base & "rest-export.htm")
-        WaitFor(Function() File.Exists(Base & "rest-export.htm") AndAlso Written(Base & "rest-export.htm").TrimEnd.EndsWith("</html>"))
+        fx.WaitFor(Function() File.Exists(Base & "rest-export.htm") AndAlso Written(Base & "rest-export.htm").TrimEnd.EndsWith("</html>"), 40)
         Assert.Contains("<td bgcolor=""#FFFFFF""><font face=""Arial"" size=""2"">Lamp 150000000021</font></td>", Written(Base & "rest-export.htm"))
         ' Printing hands print.htm to Windows' rundll32, which this machine lacks.
         Assert.ThrowsAny(Of Exception)(Sub() fx.Run(Sub() fMain.AllAuctionsToolStripMenuItem.PerformClick()))
@@ -252,13 +239,13 @@ Public Class RemainingJobsTests
         fx.Post(Sub() fMain.AddToSearchesToolStripMenuItem.PerformClick())
         Answer("http://shop.ebay.com/i.html?_nkw=tin+soldier")
         Answer("soldiers")
-        WaitFor(Function() fMain.SearchToolStripMenuItem1.DropDownItems.Cast(Of ToolStripItem).Any(Function(i) i.Text = "soldiers"), 10)
+        fx.WaitFor(Function() fMain.SearchToolStripMenuItem1.DropDownItems.Cast(Of ToolStripItem).Any(Function(i) i.Text = "soldiers"), 10)
         fx.Post(Sub() fMain.OrganizeSearchesToolStripMenuItem.PerformClick())
         Dim o As cOrganizeSearches = fx.WaitForForm(Of cOrganizeSearches)()
         fx.Run(Sub() o.lstSearches.SelectedItem = "soldiers")
         fx.Post(Sub() o.cmdRename.PerformClick())
         Answer("tin soldiers")
-        WaitFor(Function() SeekRecord("Searches", "Name", "tin soldiers") > -1, 10)
+        fx.WaitFor(Function() SeekRecord("Searches", "Name", "tin soldiers") > -1, 10)
         Assert.Equal("http://shop.ebay.com/i.html?_nkw=tin+soldier", fx.Run(Function() NordaZoDataset.Tables("Searches").Rows(SeekRecord("Searches", "Name", "tin soldiers"))("URL")))
         ' Rename and Delete close the dialog (their DialogResult is Cancel), so it is opened again.
         Do While fx.Run(Function() o.Visible)
@@ -285,7 +272,7 @@ Public Class RemainingJobsTests
         SelectOnly("150000000041")
         fx.Post(Sub() fMain.mnuAuctionsAddToBlacklist.PerformClick())
         Answer("never shipped")
-        WaitFor(Function() fMain.lstAuctions.Items.Cast(Of ListViewItem).First(Function(i) CStr(i.Tag) = "150000000041").ForeColor.ToArgb =
+        fx.WaitFor(Function() fMain.lstAuctions.Items.Cast(Of ListViewItem).First(Function(i) CStr(i.Tag) = "150000000041").ForeColor.ToArgb =
                            CInt(NordaZoDataset.Tables("Settings").Rows(0)("GridTextColorBlacklist")), 10)
         fx.Run(Sub() fMain.OptionsToolStripMenuItem.PerformClick())
         Dim f As frmSettings = fx.WaitForForm(Of frmSettings)()
@@ -322,7 +309,7 @@ Public Class RemainingJobsTests
         fx.Run(Sub() f.treeOptions.SelectedNode = f.treeOptions.Nodes("Tabs"))
         fx.Post(Sub() f.cmdAddTab.PerformClick())
         Answer("Garage")
-        WaitFor(Function() SeekRecord("Tabs", "Name", "Garage") > -1, 10)
+        fx.WaitFor(Function() SeekRecord("Tabs", "Name", "Garage") > -1, 10)
         fx.Run(Sub()
                    f.cmdOK.PerformClick()
                    fMain.Tabs.SelectedIndex = 0
@@ -338,7 +325,7 @@ Public Class RemainingJobsTests
                End Sub)
         fx.Post(Sub() f.cmdModifyTab.PerformClick())
         Answer("Shed")
-        WaitFor(Function() SeekRecord("Tabs", "Name", "Shed") > -1, 10)
+        fx.WaitFor(Function() SeekRecord("Tabs", "Name", "Shed") > -1, 10)
         fx.Run(Sub() f.cmdOK.PerformClick())
         Assert.Equal("Shed", Field("150000000061", "Tab"))
         Assert.Contains(fx.Run(Function() fMain.Tabs.TabPages.Cast(Of TabPage).Select(Function(t) t.Text.Trim).ToList), Function(t) t = "Shed")
@@ -374,7 +361,7 @@ Public Class RemainingJobsTests
                    fMain.ShowInTextEditorToolStripMenuItem.PerformClick()
                    fMain.ClearLogToolStripMenuItem.PerformClick()
                End Sub)
-        Assert.DoesNotContain("Log line for the copy.", LogText())
+        Assert.DoesNotContain("Log line for the copy.", fx.LogText())
         Assert.Contains("Log line for the copy.", File.ReadAllText(Base & "ShowLog.txt"))
     End Sub
 
@@ -386,15 +373,15 @@ Public Class RemainingJobsTests
                    NordaZoDataset.Tables("Settings").Rows(0)("LastBackupCheck") = Now.AddDays(-4)
                End Sub)
         Dim limit As Date = Now.AddSeconds(10)
-        Do Until LogText().Contains("A backup of your NordaZo database has automatically been created.") Or Now > limit
+        Do Until fx.LogText().Contains("A backup of your NordaZo database has automatically been created.") Or Now > limit
             Thread.Sleep(200)
         Loop
-        Assert.Contains("A backup of your NordaZo database has automatically been created.", LogText())
+        Assert.Contains("A backup of your NordaZo database has automatically been created.", fx.LogText())
         Assert.NotEmpty(Directory.GetFiles(Base & "Backups", "* NordaZo.xml"))
         File.Delete(Base & "rest-backup.xml")
         fx.Post(Sub() fMain.CreateBackupToolStripMenuItem.PerformClick())
         Answer(Base & "rest-backup.xml")
-        WaitFor(Function() File.Exists(Base & "rest-backup.xml"))
+        fx.WaitFor(Function() File.Exists(Base & "rest-backup.xml"), 40)
     End Sub
 
     <Fact>
