@@ -122,6 +122,7 @@ Friend Class ColumnSorter : Implements IComparer
 
     Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements System.Collections.IComparer.Compare
         Dim nReturnValue As Integer
+        Dim bDashText As Boolean
         On Error GoTo ErrorHandler
         Dim listViewX As ListViewItem = CType(x, ListViewItem)
         Dim listViewY As ListViewItem = CType(y, ListViewItem)
@@ -171,11 +172,11 @@ Friend Class ColumnSorter : Implements IComparer
         ' overrides any Numeric set above.
         If sX = "- " Then
             sX = " "
-            eColType = ColumnType.Text
+            bDashText = True
         End If
         If sY = "- " Then
             sY = " "
-            eColType = ColumnType.Text
+            bDashText = True
         End If
 
         ' Time Left cells are replaced by the Closes value of the Auctions row whose ItemNumber
@@ -185,10 +186,11 @@ Friend Class ColumnSorter : Implements IComparer
             sX = NordaZoDataset.Tables.Item("Auctions").Select("ItemNumber = '" & listViewX.Tag & "'")(0).Item("Closes")
             sY = NordaZoDataset.Tables.Item("Auctions").Select("ItemNumber = '" & listViewY.Tag & "'")(0).Item("Closes")
             eColType = ColumnType.DateTime
+            bDashText = False
         End If
 
 
-        If eColType = ColumnType.Text Then
+        If eColType = ColumnType.Text OrElse bDashText Then
             ' Compare the two items as Strings
             nReturnValue = String.Compare(sX, sY)
 
