@@ -3,7 +3,7 @@ Option Explicit On
 
 Module DetectOS
     ''' <summary>
-    ''' Returns True for XP (NT 5.1 and up), NT 6.x, and any platform not reported as Win32Windows
+    ''' Returns True for XP (NT 5.1 and up), NT 6 and later, and any platform not reported as Win32Windows
     ''' or Win32NT; everything else returns False.
     ''' </summary>
     Function RunningXPorNewer() As Boolean
@@ -42,7 +42,7 @@ Module DetectOS
                 End Select
 
             Case System.PlatformID.Win32NT
-                ' Only majors 3 to 6 are matched; any other NT major falls through and the result
+                ' Majors below 3 are not matched; they fall through and the result
                 ' is False.
                 Select Case osVer.Version.Major
                     Case 3
@@ -64,7 +64,7 @@ Module DetectOS
                             Return True
                             Exit Function
                         End If
-                    Case 6
+                    Case Is >= 6
                         'Vista and Windows 7/8 etc.
                         Return True
                         Exit Function
@@ -83,7 +83,7 @@ Module DetectOS
     End Function
 
     ''' <summary>
-    ''' Same checks as RunningXPorNewer, except that every NT 5.x version returns False; only NT 6.x
+    ''' Same checks as RunningXPorNewer, except that every NT 5.x version returns False; only NT 6 or later
     ''' or a non-Windows platform returns True.
     ''' </summary>
     Function RunningVista() As Boolean
@@ -138,7 +138,7 @@ Module DetectOS
                         'Windows 2000 / XP -> not supported
                         Return False
                         Exit Function
-                    Case 6
+                    Case Is >= 6
                         'Vista and Windows 7/8 etc.
                         Return True
                         Exit Function
