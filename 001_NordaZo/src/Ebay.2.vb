@@ -515,9 +515,9 @@ modPrepareBid_Exit:
                     Catch
                     End Try
                 End If
-                SetBusy(False)
             End If
         End If
+        SetBusy(False)
     End Sub
 
 End Module
