@@ -150,6 +150,10 @@ Partial Module Ebay
                 Exit Function
             End If
 
+        Else
+            Globals.Log.StatusLog("failed.", 3, iReturnIndex)
+            SetBusy(False)
+            SubmitFeedback = False
         End If
 
     End Function
