@@ -423,7 +423,7 @@ Partial Module Ebay
         End If
 
         If InStr(1, text, "The password you are using can be easily guessed by others") > 0 Then
-            text = modInternet.OpenURL("https://signin.ebay." & Domain & "/ws/eBayISAPI.dll?SignInWelcomePaint", "")
+            text = modInternet.OpenURL("https://signin.ebay." & Domain & "/ws/eBayISAPI.dll?SignInWelcomePaint", UserID)
         End If
 
         Log.StatusLog("ok.", 1, statusId)
@@ -562,7 +562,7 @@ Partial Module Ebay
         End If
 
 
-        Dim Dec As String
+        Dim Dec As String = "."
 
         ' if there's no decimal part then add it
         If InStr(1, Answer, Dec) = 0 Then
@@ -587,7 +587,7 @@ Partial Module Ebay
         End If
 
 
-        Dim Dec As String
+        Dim Dec As String = "."
 
         ' if there's no decimal part then add it
         If InStr(1, Answer, Dec) = 0 Then
@@ -607,6 +607,7 @@ Partial Module Ebay
         End Try
 
         ' With "," as the separator, "1,234.99" becomes "1234.99".
+        If Thou = Dec Then Thou = ","
         Answer = Replace(Answer, Thou, "")
 
         Return Answer
