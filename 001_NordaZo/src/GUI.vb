@@ -1012,7 +1012,7 @@ Ex:
             Dim s2 As String
             Dim ItemNumber As String
 
-            For i = 0 To fMain.lstAuctions.Items.Count - 1
+            For i = fMain.lstAuctions.Items.Count - 1 To 0 Step -1
                 ItemNumber = fMain.lstAuctions.Items(i).Tag
                 r = SeekRecord("Auctions", "ItemNumber", ItemNumber)
                 ' Items whose Tag has no Auctions row are skipped.
@@ -1077,7 +1077,7 @@ Ex:
             If NordaZoDataset.Tables("Auctions").Rows.Count > 0 Then
                 fMain.AllAuctionsToolStripMenuItem.Enabled = True
             Else
-                fMain.CurrentTabToolStripMenuItem.Enabled = False
+                fMain.AllAuctionsToolStripMenuItem.Enabled = False
             End If
         End If
         If NordaZoDataset.Tables("Auctions").Rows.Count = 0 Then
@@ -1196,6 +1196,7 @@ Ex:
                         End If
                     End If
                 End If
+                If MyPartyAuctionSelected Then Exit For
             Next
         End If
         If MyPartyAuctionSelected Then
@@ -1206,6 +1207,7 @@ Ex:
             fMain.mnuAuctionsPostFeedback.Enabled = False
         End If
 
+        fMain.ToolStripButtonBidImmediately.Enabled = False
         If fMain.lstAuctions.SelectedItems.Count = 1 Then
             d = SeekRecord("Auctions", "ItemNumber", fMain.lstAuctions.SelectedItems(0).Tag)
             If d > -1 Then
@@ -1295,7 +1297,7 @@ Ex:
         ' GetHicon creates an unmanaged handle that the garbage collector does not release;
         ' DestroyIcon frees it.
         hIcon = ic.GetHicon()
-        fMain.appIcon.Icon = Icon.FromHandle(hIcon)
+        fMain.appIcon.Icon = CType(Icon.FromHandle(hIcon).Clone(), Icon)
         Dim retValue As Integer
         retValue = DestroyIcon(hIcon)
     End Sub

@@ -485,7 +485,7 @@ Partial Public Class frmMain
             tmpHandle = tmpBitmap.GetHicon()
             Dim myIcon As Icon
             myIcon = Icon.FromHandle(tmpHandle)
-            appIcon.Icon = myIcon
+            appIcon.Icon = CType(myIcon.Clone(), Icon)
             ' GetHicon creates a native icon handle that Icon.FromHandle does not take ownership
             ' of. It is released on every tick so each frame does not leave a GDI handle behind.
             DestroyIcon(tmpHandle)
