@@ -236,7 +236,7 @@ Public Class SMTP
         End If
         'at this point we are ready to send the FROM command
 
-        strTemp = "MAIL FROM:<" & StripLineBreaks(mvarFrom) & " > " & vbCrLf
+        strTemp = "MAIL FROM:<" & StripLineBreaks(mvarFrom) & ">" & vbCrLf
         respError = SendMessage(System.Text.Encoding.ASCII.GetBytes(strTemp), strmStream)
         If respError = SMTPErrors.NoError Then
             respError = GetResponse(strResponse, strmStream)
@@ -317,9 +317,9 @@ Public Class SMTP
 
         'send the DATA
         strTemp = "Date: "
-        strTemp += Date.Now.ToString("ddd, d MMM yyyy ")
-        ' Only the time of day is converted to UTC; the date part comes from local time.
-        strTemp += TimeZone.CurrentTimeZone.ToUniversalTime(Date.Now).ToString("HH:mm:ss 0000 ") & vbCrLf
+        strTemp += Date.UtcNow.ToString("ddd, d MMM yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture)
+        ' The date and the time of day are both taken from UTC.
+        strTemp += " +0000" & vbCrLf
         respError = SendMessage(System.Text.Encoding.ASCII.GetBytes(strTemp), strmStream)
         If respError <> SMTPErrors.NoError Then
             strmStream.Close()
@@ -402,16 +402,17 @@ Public Class SMTP
             End If
             strTemp += "Content-Type: text/html;"
             strTemp += " charset=""iso-8859-1""" & vbCrLf
-            strTemp += vbCrLf & mvarMessageHTML & vbCrLf
+            strTemp += "Content-Transfer-Encoding: quoted-printable" & vbCrLf
+            strTemp += vbCrLf & EncodeQuotedPrintable(mvarMessageHTML, System.Text.Encoding.GetEncoding("iso-8859-1")) & vbCrLf
         Else
-
+            strTemp += "MIME-Version: 1.0" & vbCrLf
             If mvarAttachments.Count > 0 Then
                 strTemp += vbCrLf & "--#TALTEVIO_FILE_BOUNDARY#" & vbCrLf
             End If
             strTemp += "Content-Type: text/plain; charset=us-ascii" & vbCrLf
             strTemp += "Content-Transfer-Encoding: quoted-printable" & vbCrLf
 
-            strTemp += vbCrLf & mvarMessageText & vbCrLf
+            strTemp += vbCrLf & EncodeQuotedPrintable(mvarMessageText, System.Text.Encoding.ASCII) & vbCrLf
         End If
 
         If mvarAttachments.Count > 0 Then
@@ -435,8 +436,8 @@ Public Class SMTP
         ' A line holding only "." ends the DATA section; the server answers it with the 250
         ' checked below.
         strTemp += vbCrLf & "." & vbCrLf
-        ' ASCII encoding replaces any character above 127 with "?", and this covers the body text
-        ' as well.
+        ' ASCII encoding replaces any character above 127 with "?"; the body text is already
+        ' quoted-printable encoded at this point.
         respError = SendMessage(System.Text.Encoding.ASCII.GetBytes(strTemp), strmStream)
         If respError <> SMTPErrors.NoError Then
             strmStream.Close()
@@ -500,12 +501,12 @@ Public Class SMTP
         ' VB array bounds are inclusive, so this buffer holds 2049 bytes.
         Dim bResponse(2048) As Byte
         Dim iTimeStart As Double
-        iTimeStart = Date.Now.TimeOfDay.TotalSeconds
+        iTimeStart = Date.UtcNow.Ticks / TimeSpan.TicksPerSecond
         Try
             Dim i As Integer
             While Not ThisStream.DataAvailable()
                 ' Timeout is measured in seconds.
-                If (Date.Now.TimeOfDay.TotalSeconds - iTimeStart) > mvarTimeOut Then
+                If (Date.UtcNow.Ticks / TimeSpan.TicksPerSecond - iTimeStart) > mvarTimeOut Then
                     RaiseEvent OnError("Timeout waiting for data ", SMTPErrors.ErrorTimeOut)
                     Return SMTPErrors.ErrorTimeOut
                 End If
@@ -598,6 +599,33 @@ Public Class SMTP
     Private Function StripLineBreaks(ByVal Value As String) As String
         If Value Is Nothing Then Return Value
         Return Value.Replace(vbCr, "").Replace(vbLf, "")
+    End Function
+    Private Function EncodeQuotedPrintable(ByVal Value As String, ByVal Enc As System.Text.Encoding) As String
+        If Value Is Nothing Then Return ""
+        Dim sb As New System.Text.StringBuilder()
+        Dim lines() As String = Value.Replace(vbCrLf, vbLf).Replace(vbCr, vbLf).Split(CChar(vbLf))
+        For n As Integer = 0 To lines.Length - 1
+            Dim bytes() As Byte = Enc.GetBytes(lines(n))
+            Dim lineLen As Integer = 0
+            For j As Integer = 0 To bytes.Length - 1
+                Dim b As Byte = bytes(j)
+                Dim s As String
+                If (b >= 33 AndAlso b <= 126 AndAlso b <> 61) OrElse ((b = 32 OrElse b = 9) AndAlso j < bytes.Length - 1) Then
+                    s = ChrW(b)
+                Else
+                    s = "=" & b.ToString("X2")
+                End If
+                If lineLen + s.Length > 75 Then
+                    sb.Append("=" & vbCrLf)
+                    lineLen = 0
+                End If
+                If b = 46 AndAlso lineLen = 0 Then s = "=2E"
+                sb.Append(s)
+                lineLen += s.Length
+            Next
+            If n < lines.Length - 1 Then sb.Append(vbCrLf)
+        Next
+        Return sb.ToString
     End Function
 
 End Class
