@@ -61,6 +61,14 @@ Public Class ThreadedClient
                     RaiseEvent DataReceived(Me, Received)
                     Received = ""
 
+                Catch ex As System.IO.IOException
+                    ' A receive timeout is expected (TimedOut on Windows, WouldBlock under Mono); any
+                    ' other socket failure ends the connection.
+                    Dim sockEx As System.Net.Sockets.SocketException = TryCast(ex.InnerException, System.Net.Sockets.SocketException)
+                    If sockEx Is Nothing OrElse (sockEx.SocketErrorCode <> System.Net.Sockets.SocketError.TimedOut AndAlso sockEx.SocketErrorCode <> System.Net.Sockets.SocketError.WouldBlock) Then
+                        Connected = False
+                        Exit While
+                    End If
                 Catch ex As Exception
                 End Try
             End While
@@ -75,7 +83,7 @@ Public Class ThreadedClient
         Connected = False
         Client.GetStream.Flush()
         Client.Close()
-        RaiseEvent ClientClose(Me)
+        If Not ClientThread.IsAlive Then RaiseEvent ClientClose(Me)
     End Sub
 
     Public Sub SendData(ByVal Data As String)
@@ -103,16 +111,19 @@ Public Class ThreadedClient
             oStream = New System.IO.FileStream(sFilename, IO.FileMode.Open, IO.FileAccess.Read)
             bStream = New System.IO.BinaryReader(oStream)
 
-            While TotalBytesRead < inFile.Length
-                numberOfBytesRead = oStream.Read(ByteArray, 0, ByteArray.Length)
-                NWStream.Write(ByteArray, 0, numberOfBytesRead)
-                TotalBytesRead += numberOfBytesRead
-                NWStream.Flush()
-            End While
+            Try
+                While TotalBytesRead < inFile.Length
+                    numberOfBytesRead = oStream.Read(ByteArray, 0, ByteArray.Length)
+                    NWStream.Write(ByteArray, 0, numberOfBytesRead)
+                    TotalBytesRead += numberOfBytesRead
+                    NWStream.Flush()
+                End While
 
-            NWStream.Flush()
-            oStream.Close()
-            bStream.Close()
+                NWStream.Flush()
+            Finally
+                oStream.Close()
+                bStream.Close()
+            End Try
         End If
     End Sub
 
