@@ -59,7 +59,9 @@ Public Class ThreadedServer
         Stream.Close()
         cClient.ClientThread.Abort()
 
-        Clients.Remove(cClient)
+        SyncLock Clients
+            Clients.Remove(cClient)
+        End SyncLock
         RaiseEvent ClientDisConnected(cClient)
 
 
@@ -97,7 +99,9 @@ Public Class ThreadedServer
                 AddHandler Client.ClientConnect, AddressOf OnClientConnect
 
                 'put the client in the hashtable
-                Clients.Add(Client, Client)
+                SyncLock Clients
+                    Clients.Add(Client, Client)
+                End SyncLock
 
                 'start the client thread
                 Client.ClientThread.Start()
@@ -131,7 +135,9 @@ Public Class ThreadedServer
         Stream.Flush()
         Stream.Close()
         sender.Client.Close()
-        Clients.Remove(sender)
+        SyncLock Clients
+            Clients.Remove(sender)
+        End SyncLock
         sender = Nothing
     End Sub
 End Class
