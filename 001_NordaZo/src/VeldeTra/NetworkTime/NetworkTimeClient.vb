@@ -69,7 +69,7 @@ Namespace VeldeTra.NetworkTime
                 oNetTime += ts
 
                 'Convert the network time to local time
-                Dim tsOffset As TimeSpan = TimeZone.CurrentTimeZone.GetUtcOffset(oNetTime)
+                Dim tsOffset As TimeSpan = TimeZoneInfo.Local.GetUtcOffset(DateTime.SpecifyKind(oNetTime, DateTimeKind.Utc))
                 ' Adds this machine's UTC offset to turn UTC into local time.
                 Dim oLocalTime As DateTime = oNetTime + tsOffset
                 Return oLocalTime
