@@ -35,7 +35,7 @@ Public Class cClassic
 
             fComboBox.ShowDialog()
             ' An empty result means the dialog was cancelled, so nothing is read.
-            If fComboBox.Results = "" Then Exit Sub
+            If fComboBox.Results = "" Then Log.EndUpdate() : Exit Sub
 
             AccountName = fComboBox.Results
         Else
@@ -61,10 +61,13 @@ Public Class cClassic
             Try
                 reader = .ExecuteReader()
             Catch
+                .Connection.Close()
+                Log.EndUpdate()
                 MsgBox("NordaZo is unable to import your database.", MsgBoxStyle.Exclamation + MsgBoxStyle.OKOnly, "Import Database")
                 Exit Sub
             End Try
 
+            Try
             While reader.Read()
                 ' Column 0 holds the item number; SeekRecord returns -1 when it is not yet in the
                 ' local list.
@@ -143,9 +146,13 @@ Public Class cClassic
 
                 End If
             End While
-
-            reader.Close()
-            .Connection.Close()
+            Catch
+                Log.EndUpdate()
+                Throw
+            Finally
+                reader.Close()
+                .Connection.Close()
+            End Try
         End With
 
         Log.StatusLog("complete.", 1, ProgressPtr)
@@ -188,7 +195,7 @@ Public Class cClassic
             fComboBox.cboAccounts.SelectedIndex = 0
 
             fComboBox.ShowDialog()
-            If fComboBox.Results = "" Then Exit Sub
+            If fComboBox.Results = "" Then Log.EndUpdate() : Exit Sub
 
             AccountName = fComboBox.Results
         Else
@@ -212,10 +219,13 @@ Public Class cClassic
             Try
                 reader = .ExecuteReader()
             Catch
+                .Connection.Close()
+                Log.EndUpdate()
                 MsgBox("NordaZo is unable to import your database.", MsgBoxStyle.Exclamation + MsgBoxStyle.OKOnly, "Import Database")
                 Exit Sub
             End Try
 
+            Try
             While reader.Read()
                 If SeekRecord("Auctions", "ItemNumber", reader.GetValue(15)) = -1 Then
                     Auction.Valid = True
@@ -369,14 +379,14 @@ Public Class cClassic
                             Databases.NordaZoDataset.Tables("Auctions").Rows(Index).Item("ExpensesMyBid") = reader.GetValue(8)
                         End If
                         ' A shipping cost of "0" is stored as empty.
-                        If reader.GetValue(10) = "0" Then
+                        If reader.IsDBNull(10) OrElse reader.GetValue(10) = "0" Then
                             Databases.NordaZoDataset.Tables("Auctions").Rows(Index).Item("ExpensesShipping") = ""
                         Else
                             Databases.NordaZoDataset.Tables("Auctions").Rows(Index).Item("ExpensesShipping") = reader.GetValue(10)
                         End If
 
                         ' A sales tax of "0" is stored as empty.
-                        If reader.GetValue(11) = "0" Then
+                        If reader.IsDBNull(11) OrElse reader.GetValue(11) = "0" Then
                             Databases.NordaZoDataset.Tables("Auctions").Rows(Index).Item("ExpensesSalesTax") = ""
                         Else
                             Databases.NordaZoDataset.Tables("Auctions").Rows(Index).Item("ExpensesSalesTax") = reader.GetValue(11)
@@ -387,9 +397,13 @@ Public Class cClassic
                     Count += 1
                 End If
             End While
-
-            reader.Close()
-            .Connection.Close()
+            Catch
+                Log.EndUpdate()
+                Throw
+            Finally
+                reader.Close()
+                .Connection.Close()
+            End Try
         End With
 
         Log.StatusLog("complete.", 1, ProgressPtr)
