@@ -64,6 +64,9 @@ Partial Public Class cCustomizeToolbar
         For i As Integer = 0 To fMain.ToolStrip.Items.Count - 1
             If fMain.ToolStrip.Items(i).Image IsNot Nothing Then
                 Me.imgGrid.Images.Add(fMain.ToolStrip.Items(i).Image)
+            Else
+                ' Blank placeholder keeps image positions equal to toolbar positions.
+                Me.imgGrid.Images.Add(New System.Drawing.Bitmap(1, 1))
             End If
         Next
     End Sub
