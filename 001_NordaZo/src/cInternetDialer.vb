@@ -2,9 +2,9 @@ Option Strict Off
 Option Explicit On
 
 Public Class cInternetDialer
-  Public Declare Function InternetAutodial Lib "wininet.dll" (ByVal dwFlags As Long, _
-                         ByVal dwReserved As Long) As Long
-  Private Declare Function InternetAutodialHangup Lib "wininet.dll" (ByVal dwReserved As Long) As Long
+  Public Declare Function InternetAutodial Lib "wininet.dll" (ByVal dwFlags As Integer, _
+                         ByVal dwReserved As IntPtr) As Integer
+  Private Declare Function InternetAutodialHangup Lib "wininet.dll" (ByVal dwReserved As IntPtr) As Integer
   Private Const INTERNET_AUTODIAL_FORCE_ONLINE As Integer = 1
   Private Const INTERNET_AUTODIAL_FORCE_UNATTENDED As Integer = 2
 
