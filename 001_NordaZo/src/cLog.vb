@@ -264,6 +264,7 @@ Public Class cLog
                 System.Windows.Forms.Application.DoEvents()
             Loop While (blnBusy)
             blnBusy = True
+            Try
             ' Reads Log.txt rather than the list, so the copy reflects the last save.
             Dim aStreamReader As StreamReader = File.OpenText(AppDomain.CurrentDomain.BaseDirectory & "Log.txt")
             sTemp = aStreamReader.ReadToEnd()
@@ -278,7 +279,9 @@ Public Class cLog
             sTemp = Replace(sTemp, "|", "   ")
             aDataObject.SetData(DataFormats.Text, sTemp)
             Clipboard.SetDataObject(aDataObject)
+            Finally
             blnBusy = False
+            End Try
         End If
     End Sub
 
@@ -288,6 +291,7 @@ Public Class cLog
                 System.Windows.Forms.Application.DoEvents()
             Loop While (blnBusy)
             blnBusy = True
+            Try
             Dim aStreamReader As StreamReader = File.OpenText(AppDomain.CurrentDomain.BaseDirectory & "Log.txt")
             Dim sTemp As String = aStreamReader.ReadToEnd()
             aStreamReader.Close()
@@ -306,7 +310,9 @@ Public Class cLog
             aStreamWriter.WriteLine(sTemp)
             aStreamWriter.Close()
             aFileStream.Close()
+            Finally
             blnBusy = False
+            End Try
             Call RunProgram(AppDomain.CurrentDomain.BaseDirectory & "ShowLog.txt")
         End If
     End Sub
