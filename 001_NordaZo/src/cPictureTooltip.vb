@@ -50,7 +50,9 @@ Public Class cPictureTooltip
                 y = ratio * y
             End If
             bm = New Bitmap(img, CInt(x), CInt(y))
+            Dim oldImage As Image = picThumbnail.Image
             picThumbnail.Image = CType(bm, Image)
+            If oldImage IsNot Nothing Then oldImage.Dispose()
             picThumbnail.Height = CInt(y)
             picThumbnail.Width = CInt(x)
             ' The borderless form takes the thumbnail's size.
@@ -58,6 +60,8 @@ Public Class cPictureTooltip
             Me.Height = picThumbnail.Height
         Catch
             'VB picture loader doesn't handle a lot of formats (webp)
+        Finally
+            If img IsNot Nothing Then img.Dispose()
         End Try
 
     End Sub
