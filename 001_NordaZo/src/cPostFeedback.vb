@@ -7,6 +7,7 @@ Option Explicit On
 Public Class cPostFeedback
 
     Private DefaultComment As String
+    Private OKClicked As Boolean
 
     Private Const CS_DROPSHADOW As Integer = &H20000
 
@@ -46,6 +47,7 @@ Public Class cPostFeedback
 #Region "--- Form Actions ---"
 
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
+        Me.OKClicked = True
         Me.Close()
     End Sub
 
@@ -53,6 +55,12 @@ Public Class cPostFeedback
         ' After Cancel, Comment returns the literal CANCEL, so that text marks a cancelled dialog.
         Me.DefaultComment = "CANCEL"
         Me.Close()
+    End Sub
+
+    Private Sub cPostFeedback_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+        ' Any close other than OK, including the window's close button, counts as Cancel.
+        If Not Me.OKClicked Then Me.DefaultComment = "CANCEL"
+        Me.OKClicked = False
     End Sub
 
     Private Sub cboComments_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboComments.SelectedIndexChanged
