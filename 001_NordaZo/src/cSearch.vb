@@ -77,7 +77,7 @@ Public Class cSearch
 
 NextItem:
 
-        If ListIndex <= fMain.lstAuctions.Items.Count - 1 Then
+        If ListIndex <= NordaZoDataset.Tables("Auctions").Rows.Count - 1 Then
 
             For i = ListIndex To NordaZoDataset.Tables("Auctions").Rows.Count - 1
                 With NordaZoDataset.Tables("Auctions").Rows(i)
