@@ -31,7 +31,7 @@ Partial Module Ebay
       userID = NordaZoDataset.Tables("Settings").Rows(0)("DefaultUserID")
 
       Dim AuctionIndex As Integer = SeekRecord("Auctions", "ItemNumber", ItemNumber)
-      If AuctionIndex > 0 Then
+      If AuctionIndex > -1 Then
         Dim UserIndex As Integer = SeekRecord("Users", "UserID", NordaZoDataset.Tables("Auctions").Rows(AuctionIndex)("BiddingAccount"))
         If UserIndex <> -1 Then
           userID = NordaZoDataset.Tables("Auctions").Rows(AuctionIndex)("BiddingAccount")
@@ -40,6 +40,7 @@ Partial Module Ebay
     End If
 
     ItemNumber = ItemNumber.Trim
+    Dim AdultSignInTried As Boolean = False
 
 ' GoTo StartOver lands here after an adult sign-in, and the whole page is fetched and parsed again
 ' with the signed-in session.
@@ -179,6 +180,11 @@ StartOver:
         Log.StatusLog("You have requested an auction in the mature audiences section, automatically enabling adult logins.", 1, -1)
       End If
 
+      If AdultSignInTried Then
+        Auction.Valid = False
+        Return Auction
+      End If
+      AdultSignInTried = True
       SignIn(userID, False)
       GoTo StartOver
     End If
@@ -485,7 +491,7 @@ StartOver:
                 strTime = Mid(HTMLInLowercase, i4 + 10, 10)
                 Dim dtsttime As DateTime
                 dtsttime = Nothing
-                dtsttime = Date.Parse("January 1 1970 12:00:00 am")
+                dtsttime = New DateTime(1970, 1, 1, 0, 0, 0)
                 dtsttime = dtsttime.AddSeconds(Val(strTime))
 
                 Dim i6 As Integer
@@ -1948,7 +1954,7 @@ StartOver:
               Closes = Mid(HTML, i + 1, i2 - i - 1)
 
               Auction.Seller = HttpUtility.HtmlDecode(Closes)
-              Auction.Seller = HttpUtility.UrlDecode(Closes)
+              Auction.Seller = HttpUtility.UrlDecode(Auction.Seller)
             End If
           End If
         End If
@@ -2586,6 +2592,9 @@ StartOver:
           Loop Until i = 0
         End If
       End If
+
+      HTML = Auction.HTML
+      HTMLInLowercase = HTML.ToLower
 
       i = InStr(1, Auction.HTML, "ss0ImageUrls")
       If i > 0 Then

@@ -111,7 +111,7 @@ Public Class RemainingJobsTests
             fx.WaitFor(Function() True, 40)
             fx.Post(Sub() fMain.IveWonToolStripMenuItem.PerformClick())
             ' The address is read when the item is added closed, or else at its final update.
-            ChooseAccountUntil(Function() fx.LogText().Contains("Searching for items you have won... complete.") AndAlso CStr(Field("150000000001", "SellerEmailAddress")) <> "")
+            ChooseAccountUntil(Function() fx.LogText().Contains("new auctions were added.") AndAlso CStr(Field("150000000001", "SellerEmailAddress")) <> "")
         Finally
             standIn.Kill()
         End Try
