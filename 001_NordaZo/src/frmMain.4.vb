@@ -66,10 +66,11 @@ Partial Public Class frmMain
                         If Not myDir.Exists Then Directory.CreateDirectory(AppDomain.CurrentDomain.BaseDirectory & "Backups")
                         Dim backupFolder As String = "Backups\" & Format(Now, "yyyy MMM dd (hh.mm.ss tt)") & " NordaZo.xml"
                         FileCopy(AppDomain.CurrentDomain.BaseDirectory & "nordazo.xml", AppDomain.CurrentDomain.BaseDirectory & backupFolder)
-                        ' Unlike the crash path above, the database is not reopened here. The file
-                        ' is gone when FirstRun is tested below, so this start counts as a first
-                        ' run.
+                        ' As in the crash path above, the database is then opened again without
+                        ' the file. The file is gone when FirstRun is tested below, so this start
+                        ' counts as a first run.
                         File.Delete(AppDomain.CurrentDomain.BaseDirectory & "nordazo.xml")
+                        OpenDatabase()
                     End If
                 End If
             End If
@@ -199,14 +200,15 @@ Partial Public Class frmMain
         DrawSearchesMenu()
 
         If NordaZoDataset.Tables("Settings").Rows(0).Item("CheckIfAlreadyRunning") = True Then
-            ' Application.Exit returns to this method, so the remaining load steps still run after
-            ' it. The marker written above is removed so this refused start is not later read as a
+            ' Application.Exit returns to this method, so the load is left at once after it. The
+            ' marker written above is removed so this refused start is not later read as a
             ' crash.
             If IsApplicationAlreadyRunning() = True Then
                 MsgBox("You are already running NordaZo, you can reactivate it by double-clicking on it's icon in the system tray.  Click the arrow next to the tray if the icon is hidden.", MsgBoxStyle.Critical, "Application Already Running")
                 If File.Exists(AppDomain.CurrentDomain.BaseDirectory & "running.tmp") Then File.Delete(AppDomain.CurrentDomain.BaseDirectory & "running.tmp")
                 ClosingBecauseAlreadyRunning = True
                 Application.Exit()
+                Exit Sub
             End If
         End If
 
