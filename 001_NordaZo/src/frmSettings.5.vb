@@ -471,6 +471,11 @@ Partial Public Class frmSettings
         NewName = NewName.Trim
         If NewName = "" Then Exit Sub
 
+        If LCase(NewName) <> LCase(CurrentName) AndAlso Databases.SeekRecord("Tabs", "Name", NewName) > -1 Then
+            MsgBox("That tab is already in your list.", vbOKOnly, "Modify")
+            Exit Sub
+        End If
+
         ' The list is renamed first, but the table row is still found by CurrentName, so the
         ' lookup below must use the old name.
         lstTabs.Items.Item(lstTabs.SelectedIndex) = NewName
@@ -487,9 +492,8 @@ Partial Public Class frmSettings
         Next i
 
         'deal with any orphaned auctions
-        If Databases.NordaZoDataset.Tables("Auctions").Rows.Count = 0 Then Exit Sub
         ' If the renamed tab was SelectedTab, SelectedTab moves to the first tab in the list, not
-        ' to the new name. This and the loop below are skipped when there are no auctions.
+        ' to the new name.
         If CurrentName = SelectedTab Then SelectedTab = lstTabs.Items(0)
         For i = 0 To Databases.NordaZoDataset.Tables("Auctions").Rows.Count - 1
             ' Auctions on the old name follow the rename, so none are left pointing at a tab that
