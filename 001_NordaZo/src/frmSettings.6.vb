@@ -575,7 +575,7 @@ Partial Public Class frmSettings
 
     cboSoundsFilenames.Items.Add("(None)")
 
-    dataSounds.Seek("Name", CType(cboSoundsScheme.SelectedItem, String))
+    dataSounds.Seek("Name", lstSoundsProgramEvents.Items(Utilities.GetListViewSelected(lstSoundsProgramEvents)).SubItems(1).Text)
 
     For i = 0 To cboSoundsFilenames.Items.Count - 1
       strLocation = dataSounds.GetField("Location")
