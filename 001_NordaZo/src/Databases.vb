@@ -259,8 +259,9 @@ Module Databases
         For i = 0 To NordaZoDataset.Tables(Table).Rows.Count - 1
             ' Both sides are lowercased, so the match ignores case: "ABC" finds "abc". A DBNull
             ' field turns into "", so an empty Value matches the first row whose field is null or
-            ' empty. Value must not be Nothing, since ToLower is called on it.
-            If NordaZoDataset.Tables(Table).Rows(i).Item(Field).ToString.ToLower = Value.ToLower Then
+            ' empty. Value must not be Nothing, since ToLower is called on it. Rows deleted since
+            ' the last load can't be read and are passed over.
+            If NordaZoDataset.Tables(Table).Rows(i).RowState <> DataRowState.Deleted AndAlso NordaZoDataset.Tables(Table).Rows(i).Item(Field).ToString.ToLower = Value.ToLower Then
                 ' Only the first match is returned, as its position in Rows.
                 SeekRecord = i
                 Exit Function

@@ -211,6 +211,12 @@ Partial Public Class frmSettings
 
         If strAccount = "" Then Exit Sub
 
+        Dim iExisting As Integer = SeekRecord("Users", "UserID", strAccount)
+        If iExisting > -1 And iExisting <> iRow Then
+            MsgBox("That eBay account is already in your list.", MsgBoxStyle.OkOnly, "Modify")
+            Exit Sub
+        End If
+
         Dim ibPassword As New cInputBox
         ibPassword.Display("Modify", "Please enter your eBay account password", strPassword)
         ibPassword.Password()
@@ -313,7 +319,7 @@ Partial Public Class frmSettings
         ' row added since then is removed at once.
         NordaZoDataset.Tables("Comments").Rows(iRow).Delete()
         lstComments.Items.RemoveAt(iPosition)
-        If NordaZoDataset.Tables("Comments").Rows.Count > 0 Then
+        If lstComments.Items.Count > 0 Then
             If iPosition = 0 Then
                 lstComments.Items(0).Selected = True
             Else
