@@ -136,6 +136,14 @@ Partial Public Class frmSettings
             Comment = NordaZoDataset.Tables("Blacklist").Rows(DataRowPosition).Item("Reason")
             UserID = InputBox("Please enter the eBay userid to be blacklisted", "Modify", UserID)
 
+            If UserID <> "" Then
+                Dim ExistingPosition As Integer = SeekRecord("Blacklist", "UserID", UserID)
+                If ExistingPosition > -1 AndAlso ExistingPosition <> DataRowPosition Then
+                    MsgBox("That eBay account is already in your list.", , "Modify")
+                    Exit Sub
+                End If
+            End If
+
             ' A blank user id, which is also what Cancel returns, leaves the entry untouched,
             ' because nothing has been deleted yet at this point.
             If UserID <> "" Then
@@ -188,10 +196,15 @@ Partial Public Class frmSettings
             ' White text is used for the selected row so it stays readable on the selection
             ' background.
             If e.Index = lsteBayAccounts.SelectedIndex Then
-                e.Graphics.DrawString(CType(sender, ListBox).Items(e.Index).ToString(), fontToUse, New SolidBrush(Color.White), e.Bounds)
+                Using textBrush As New SolidBrush(Color.White)
+                    e.Graphics.DrawString(CType(sender, ListBox).Items(e.Index).ToString(), fontToUse, textBrush, e.Bounds)
+                End Using
             Else
-                e.Graphics.DrawString(CType(sender, ListBox).Items(e.Index).ToString(), fontToUse, New SolidBrush(e.ForeColor), e.Bounds)
+                Using textBrush As New SolidBrush(e.ForeColor)
+                    e.Graphics.DrawString(CType(sender, ListBox).Items(e.Index).ToString(), fontToUse, textBrush, e.Bounds)
+                End Using
             End If
+            If fontToUse IsNot e.Font Then fontToUse.Dispose()
         Catch ex As Exception
 
         End Try
