@@ -12,8 +12,8 @@ Module modEmail
 	''' </summary>
 	Public Function SendMail(ByVal txtTo As String, ByVal txtSubject As String, ByVal txtBody As String) As String
 
-		Dim objMsg As MailMessage
-		Dim objSMTP As SmtpClient
+		Dim objMsg As MailMessage = Nothing
+		Dim objSMTP As SmtpClient = Nothing
 
 		Try
 			objMsg = New MailMessage
@@ -56,6 +56,9 @@ Module modEmail
 
 		Catch ex As Exception
 			Return ex.Message
+		Finally
+			If objSMTP IsNot Nothing Then objSMTP.Dispose()
+			If objMsg IsNot Nothing Then objMsg.Dispose()
 		End Try
 
 
