@@ -57,7 +57,7 @@ Module modInternet
                                 Case Else
                                     Return True
                             End Select
-                        Case 6
+                        Case Is >= 6
                             Return True 'windows vista and up
                     End Select
                 Case PlatformID.Win32Windows ' I'm working with 95 or 98
@@ -107,7 +107,7 @@ Module modInternet
         If SPos > 0 Then
             ebaycookies = Mid(Cookies, SPos)
             SPos = InStr(1, ebaycookies, ";", CompareMethod.Binary)
-            ebaycookies = Left(ebaycookies, SPos - 1)
+            If SPos > 0 Then ebaycookies = Left(ebaycookies, SPos - 1)
         End If
 
         'strip out the useless wl cookie from ebaycookies
@@ -131,7 +131,7 @@ Module modInternet
             ' semicolon.
             snaxxcookies = Mid(Cookies, SPos + 1)
             SPos = InStr(1, snaxxcookies, ";", CompareMethod.Binary)
-            snaxxcookies = Left(snaxxcookies, SPos - 1)
+            If SPos > 0 Then snaxxcookies = Left(snaxxcookies, SPos - 1)
         End If
 
         'so for now we will check to see if ^sin=in exists with ,s=newcode now, and if it does
@@ -308,20 +308,25 @@ Module modInternet
         Dim WebResp As System.Net.WebResponse
         Dim WebReq As HttpWebRequest = HttpWebRequest.Create(URL)
         WebResp = WebReq.GetResponse()
-        Dim ImgFile As System.IO.FileStream
-        ImgFile = New System.IO.FileStream(Outfile, IO.FileMode.OpenOrCreate)
-        Dim ResponseStream As System.IO.Stream = WebResp.GetResponseStream()
-        ' 8192-byte buffer. BytesRead starts at 1 so the loop runs at least once, and Read returns
-        ' 0 at end of stream.
-        Dim Picture(8191) As Byte
-        Dim BytesRead As Integer
-        BytesRead = 1
-        Do While BytesRead <> 0
-            BytesRead = ResponseStream.Read(Picture, 0, Picture.Length)
-            ImgFile.Write(Picture, 0, BytesRead)
-        Loop
-        ResponseStream.Close()
-        ImgFile.Close()
+        Dim ImgFile As System.IO.FileStream = Nothing
+        Dim ResponseStream As System.IO.Stream = Nothing
+        Try
+            ImgFile = New System.IO.FileStream(Outfile, IO.FileMode.Create)
+            ResponseStream = WebResp.GetResponseStream()
+            ' 8192-byte buffer. BytesRead starts at 1 so the loop runs at least once, and Read returns
+            ' 0 at end of stream.
+            Dim Picture(8191) As Byte
+            Dim BytesRead As Integer
+            BytesRead = 1
+            Do While BytesRead <> 0
+                BytesRead = ResponseStream.Read(Picture, 0, Picture.Length)
+                ImgFile.Write(Picture, 0, BytesRead)
+            Loop
+        Finally
+            If ResponseStream IsNot Nothing Then ResponseStream.Close()
+            If ImgFile IsNot Nothing Then ImgFile.Close()
+            WebResp.Close()
+        End Try
     End Function
 
     Private Sub ProxySettings_Classic()
