@@ -134,7 +134,7 @@ Module modWebServer
         Outfile.WriteLine("      <td width=""19"" bgcolor=""#FFFFFF""></td>")
         Outfile.WriteLine("      <td vAlign=""top"" width=""534"" class=""dropshad"" bgcolor=""#FFFFFF"">")
         Outfile.WriteLine("		<b><font face=""Arial"" size=""4"">Auction Properties</font></b><br><br>")
-        Outfile.WriteLine("		<font face=""Arial"" size=""3"">""" & Title & """</font><br><br><br>")
+        Outfile.WriteLine("		<font face=""Arial"" size=""3"">""" & HttpUtility.HtmlEncode(Title) & """</font><br><br><br>")
         Outfile.WriteLine("<form method=""POST"" action="""">")
         Outfile.WriteLine("<input type=hidden name=remoteaccess value=>")
         Outfile.WriteLine("	<input type=""hidden"" name=""itemnumber"" value=""" & ItemNumber & """></p>")
@@ -191,7 +191,7 @@ Cleanup:
             iPos = InStr(1, sData(i), "=")
             If iPos > 0 Then
                 If Left(sData(i), iPos - 1).Trim.ToLower = Field Then
-                    GetParameter = Mid(sData(i), iPos + 1).Trim
+                    GetParameter = HttpUtility.UrlDecode(Mid(sData(i), iPos + 1)).Trim
                     Exit For
                 End If
             End If
@@ -292,8 +292,6 @@ CleanUp:
             Exit Function
         End If
         
-        sLine = HttpUtility.UrlDecode(sLine)
-
         Button = GetParameter(sLine, "submit")
         If Button = "" Then
             ProcessWebRequest = "index.html"
@@ -352,6 +350,7 @@ CleanUp:
                 ItemNumber = GetParameter(sLine, "auctions")
                 If ItemNumber = "" Then GoTo DefaultExit
                 RowNumber = SeekRecord("Auctions", "ItemNumber", ItemNumber)
+                If RowNumber = -1 Then GoTo DefaultExit
                 NordaZoDataset.Tables("Auctions").Rows(RowNumber).Delete()
                 If System.IO.File.Exists(AppDomain.CurrentDomain.BaseDirectory & "Auctions\" & ItemNumber & ".mht") Then
                     System.IO.File.Delete(AppDomain.CurrentDomain.BaseDirectory & "Auctions\" & ItemNumber & ".mht")
@@ -374,6 +373,7 @@ CleanUp:
             Case "save settings", "Save Settings"
                 ItemNumber = GetParameter(sLine, "itemnumber")
                 RowNumber = SeekRecord("Auctions", "ItemNumber", ItemNumber)
+                If RowNumber = -1 Then GoTo DefaultExit
                 ItemNumber = GetParameter(sLine, "mybidamount")
                 NordaZoDataset.Tables("Auctions").Rows(RowNumber).Item("MyBidAmount") = ItemNumber
                 ItemNumber = GetParameter(sLine, "mybidquantity")
@@ -423,6 +423,7 @@ DefaultExit:
         
         Dim fsOutput As New System.IO.FileStream(AppDomain.CurrentDomain.BaseDirectory & "Web Server\main.html", System.IO.FileMode.Create, System.IO.FileAccess.Write)
         Dim Outfile As New System.IO.StreamWriter(fsOutput)
+        Try
 
         Outfile.WriteLine("<html>")
         Outfile.WriteLine("<title>NordaZo Remote Access</title>")
@@ -500,9 +501,9 @@ DefaultExit:
                         Outfile.Write("		<td bgcolor=""#FFFFFF"">")
                     End If
                     If NordaZoDataset.Tables("Columns").Rows(i)("Name") = "Item" Then
-                        Outfile.WriteLine("<font face=""Arial"" size=""2""><a target=""_blank"" href=""http://cgi." & GetServer("") & "/ws/eBayISAPI.dll?ViewItem&item=" & TableField(i, LastRow) & """>" & TableField(i, LastRow) & "</a></font></td>")
+                        Outfile.WriteLine("<font face=""Arial"" size=""2""><a target=""_blank"" href=""http://cgi." & GetServer("") & "/ws/eBayISAPI.dll?ViewItem&item=" & HttpUtility.HtmlEncode(TableField(i, LastRow)) & """>" & HttpUtility.HtmlEncode(TableField(i, LastRow)) & "</a></font></td>")
                     Else
-                        Outfile.WriteLine("<font face=""Arial"" size=""2"">" & TableField(i, LastRow) & "</font></td>")
+                        Outfile.WriteLine("<font face=""Arial"" size=""2"">" & IIf(i = 0, TableField(i, LastRow), HttpUtility.HtmlEncode(TableField(i, LastRow))) & "</font></td>")
                     End If
                 Next
 
@@ -553,7 +554,9 @@ DefaultExit:
         Outfile.WriteLine("</center>")
         Outfile.WriteLine("</body>")
         Outfile.WriteLine("</html>")
-        Outfile.Close()
-        fsOutput.Close()
+        Finally
+            Outfile.Close()
+            fsOutput.Close()
+        End Try
     End Sub
 End Module
