@@ -50,6 +50,11 @@ Public Class WebServerTests
             Dim tMain As String = tBrowser.UploadString("http://127.0.0.1:" & tPort & "/", "remoteaccess=&username=remote&password=s3cret&submit=Login")
             Assert.Contains("value=""140000000011""", tMain)
             Assert.Contains("Pewter jug", tMain)
+            ' A number no longer in the list is answered with the main page.
+            Assert.Contains("Pewter jug", tBrowser.UploadString("http://127.0.0.1:" & tPort & "/", "auctions=140000000099&submit=Delete+Auction"))
+            ' A password holding "&" and "=" comes URL-encoded, as a browser sends it, and signs in.
+            fx.Run(Sub() NordaZoDataset.Tables("Settings").Rows(0)("WebServerPassword") = Cipher.Encrypt("s3&c=ret"))
+            Assert.Contains("Pewter jug", tBrowser.UploadString("http://127.0.0.1:" & tPort & "/", "remoteaccess=&username=remote&password=s3%26c%3Dret&submit=Login"))
         Finally
             fx.Run(Sub()
                        WebServer.cServer.StopServer()
