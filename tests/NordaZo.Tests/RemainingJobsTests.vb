@@ -151,8 +151,13 @@ Public Class RemainingJobsTests
             fx.WaitFor(Function() True, 40)
             fx.Post(Sub() fMain.mnuAuctionsPostFeedback.PerformClick())
             Dim d As cPostFeedback = fx.WaitForForm(Of cPostFeedback)()
+            ' Closed by its window's close box, the dialog posts nothing.
+            fx.Run(Sub() d.Close())
+            fx.Post(Sub() fMain.mnuAuctionsPostFeedback.PerformClick())
+            d = fx.WaitForForm(Of cPostFeedback)()
             fx.Run(Sub() d.cmdOK.PerformClick())
             fx.WaitFor(Function() fx.LogText().Contains("Posting feedback for ""restseller"" on auction #150000000002 ""Won box 2""... ok."), 40)
+            Assert.Single(Split(fx.LogText(), vbLf).Where(Function(l) l.Contains("Posting feedback for ""restseller"" on auction #150000000002")))
             fx.Post(Sub() ShowProperties("150000000003"))
             Dim p As frmProperties = fx.WaitForForm(Of frmProperties)()
             Try
