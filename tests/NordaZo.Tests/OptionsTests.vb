@@ -97,4 +97,20 @@ Public Class OptionsTests
                End Sub)
     End Sub
 
+    <Fact>
+    Public Sub EveryStoredFeedbackCommentCanBeRemoved()
+        fx.Run(Sub() NordaZoDataset.Tables("Comments").AcceptChanges())
+        Dim f As frmSettings = OpenOptions("Feedback Comments")
+        fx.Run(Sub()
+                   Try
+                       Do While f.lstComments.Items.Count > 0
+                           f.lstComments.Items(0).Selected = True
+                           f.cmdCommentRemove.PerformClick()
+                       Loop
+                   Finally
+                       f.cmdCancel.PerformClick()
+                   End Try
+               End Sub)
+    End Sub
+
 End Class
