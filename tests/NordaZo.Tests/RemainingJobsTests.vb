@@ -111,7 +111,7 @@ Public Class RemainingJobsTests
             fx.WaitFor(Function() True, 40)
             fx.Post(Sub() fMain.IveWonToolStripMenuItem.PerformClick())
             ' The address is read when the item is added closed, or else at its final update.
-            ChooseAccountUntil(Function() fx.LogText().Contains("Searching for items you have won... complete.") AndAlso CStr(Field("150000000001", "SellerEmailAddress")) <> "")
+            ChooseAccountUntil(Function() fx.LogText().Contains("new auctions were added.") AndAlso CStr(Field("150000000001", "SellerEmailAddress")) <> "")
         Finally
             standIn.Kill()
         End Try
@@ -151,8 +151,13 @@ Public Class RemainingJobsTests
             fx.WaitFor(Function() True, 40)
             fx.Post(Sub() fMain.mnuAuctionsPostFeedback.PerformClick())
             Dim d As cPostFeedback = fx.WaitForForm(Of cPostFeedback)()
+            ' Closed by its window's close box, the dialog posts nothing.
+            fx.Run(Sub() d.Close())
+            fx.Post(Sub() fMain.mnuAuctionsPostFeedback.PerformClick())
+            d = fx.WaitForForm(Of cPostFeedback)()
             fx.Run(Sub() d.cmdOK.PerformClick())
             fx.WaitFor(Function() fx.LogText().Contains("Posting feedback for ""restseller"" on auction #150000000002 ""Won box 2""... ok."), 40)
+            Assert.Single(Split(fx.LogText(), vbLf).Where(Function(l) l.Contains("Posting feedback for ""restseller"" on auction #150000000002")))
             fx.Post(Sub() ShowProperties("150000000003"))
             Dim p As frmProperties = fx.WaitForForm(Of frmProperties)()
             Try
