@@ -565,9 +565,9 @@ Public Class SMTP
         ' Rejected addresses are removed only after the loop, because removing them inside the For
         ' Each would change the collection being enumerated. The removal changes the caller's
         ' list, so the TO and CC headers later list only accepted addresses.
-        Dim Remvoe As Recipient
-        For Each Remvoe In al
-            Recip.RemoveRecipient((Remvoe))
+        Dim Rejected As Recipient
+        For Each Rejected In al
+            Recip.RemoveRecipient(Rejected)
         Next
     End Function
     Private Function ConvertToBase64(ByVal strFile As String) As String
