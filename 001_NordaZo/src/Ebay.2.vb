@@ -9,7 +9,7 @@ Partial Module Ebay
     Public Function ConvertPrice(ByVal Price As String) As String
         ' This function attempts to convert text dollar amounts to numeric values
 
-        On Error GoTo modPrepareBid_Exit
+        On Error GoTo ConvertPrice_Exit
 
         Dim Result As String
         Dim TempKey As RegistryKey
@@ -23,7 +23,7 @@ Partial Module Ebay
 
         Result = Replace(Result, OriginalSeperator, "")
 
-modPrepareBid_Exit:
+ConvertPrice_Exit:
         Return Result
 
     End Function
