@@ -22,17 +22,17 @@ Partial Public Class frmMain
             If ex.StackTrace IsNot Nothing Then strStackEx = ex.StackTrace.ToString
             MsgBox(strEx & vbCrLf & strInnerEx & vbCrLf & strStackEx, , "DB Crash")
 
-            Dim BAKM As New cMessageBox
-            BAKM.DefaultNo = True
-            BAKM.Display("Your NordaZo database is damaged, the software may not have shut down correctly the last time you used it.  Would you like to remove all your settings and auctions to try to fix the problem?  You can later restore your last automatic backup from the file menu.", MsgBoxStyle.YesNo, "Safe Mode", 0)
+            Dim SafeModePrompt As New cMessageBox
+            SafeModePrompt.DefaultNo = True
+            SafeModePrompt.Display("Your NordaZo database is damaged, the software may not have shut down correctly the last time you used it.  Would you like to remove all your settings and auctions to try to fix the problem?  You can later restore your last automatic backup from the file menu.", MsgBoxStyle.YesNo, "Safe Mode", 0)
             ' Display returns before the user answers, so messages are pumped until Results
             ' becomes non-zero. Zero means no answer yet.
             Do
                 Application.DoEvents()
-            Loop Until BAKM.Results <> 0
+            Loop Until SafeModePrompt.Results <> 0
             ' Answering No ends the process at once, because the rest of the load needs a readable
             ' database.
-            If BAKM.Results = vbYes Then
+            If SafeModePrompt.Results = vbYes Then
                 If File.Exists(AppDomain.CurrentDomain.BaseDirectory & "nordazo.xml") Then
                     If Not Directory.Exists(AppDomain.CurrentDomain.BaseDirectory & "Backups") Then Directory.CreateDirectory(AppDomain.CurrentDomain.BaseDirectory & "Backups")
                     ' The time uses periods instead of colons because colons are not allowed in
@@ -53,14 +53,14 @@ Partial Public Class frmMain
 
         If NordaZoDataset.Tables("Settings").Rows(0).Item("SafeMode") = True Then
             If File.Exists(AppDomain.CurrentDomain.BaseDirectory & "running.tmp") Then
-                Dim BAKM As New cMessageBox
-                BAKM.DefaultNo = True
-                BAKM.Display("NordaZo did not shut down correctly the last time you used it.  Would you like to remove all your settings and auctions to try to fix the problem?  You can later restore your last automatic backup from the file menu.", MsgBoxStyle.YesNo, "Safe Mode", 30)
+                Dim SafeModePrompt As New cMessageBox
+                SafeModePrompt.DefaultNo = True
+                SafeModePrompt.Display("NordaZo did not shut down correctly the last time you used it.  Would you like to remove all your settings and auctions to try to fix the problem?  You can later restore your last automatic backup from the file menu.", MsgBoxStyle.YesNo, "Safe Mode", 30)
                 ' Same wait as above. Results stays 0 until the prompt is answered.
                 Do
                     Application.DoEvents()
-                Loop Until BAKM.Results <> 0
-                If BAKM.Results = vbYes Then
+                Loop Until SafeModePrompt.Results <> 0
+                If SafeModePrompt.Results = vbYes Then
                     If File.Exists(AppDomain.CurrentDomain.BaseDirectory & "nordazo.xml") Then
                         Dim myDir As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory & "Backups")
                         If Not myDir.Exists Then Directory.CreateDirectory(AppDomain.CurrentDomain.BaseDirectory & "Backups")
