@@ -88,7 +88,7 @@ Module modInternet
         Dim EPos As Integer
         Dim Cookies As String
         Dim ebaycookies As String
-        Dim snaxxcookies As String
+        Dim sessioncookies As String
         Dim recno As Integer
 
         'read the eBay account signin cookie
@@ -129,19 +129,19 @@ Module modInternet
         If SPos > 0 Then
             ' SPos + 1 skips the comma, so the value kept starts at "s=" and runs to the next
             ' semicolon.
-            snaxxcookies = Mid(Cookies, SPos + 1)
-            SPos = InStr(1, snaxxcookies, ";", CompareMethod.Binary)
-            If SPos > 0 Then snaxxcookies = Left(snaxxcookies, SPos - 1)
+            sessioncookies = Mid(Cookies, SPos + 1)
+            SPos = InStr(1, sessioncookies, ";", CompareMethod.Binary)
+            If SPos > 0 Then sessioncookies = Left(sessioncookies, SPos - 1)
         End If
 
         'so for now we will check to see if ^sin=in exists with ,s=newcode now, and if it does
         'place it in front, if not just return the ,s= cookie
         If InStr(1, Cookies, "^sin=in", CompareMethod.Binary) > 0 Then
-            Cookies = "^sin=in;" & snaxxcookies
+            Cookies = "^sin=in;" & sessioncookies
         Else
-            Cookies = snaxxcookies
+            Cookies = sessioncookies
         End If
-        Cookies = snaxxcookies
+        Cookies = sessioncookies
 
         'must signin with both the ,
         If ebaycookies <> "" Then
