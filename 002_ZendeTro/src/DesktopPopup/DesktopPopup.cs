@@ -211,7 +211,7 @@ namespace ZendeTro.DesktopPopup
 		/// Fading and the shadow both depend on layered windows and a colour depth above 8 bits.
 		/// When either is missing, InitializePopup turns both off whatever the properties say.
 		/// </summary>
-		private bool TransparancySupported()
+		private bool TransparencySupported()
 		{
 			return (OSFeature.Feature.GetVersionPresent(OSFeature.LayeredWindows) != null && ColorDepth() > 8);
 		}
@@ -224,7 +224,7 @@ namespace ZendeTro.DesktopPopup
 		private void InitializePopup(DesktopPopupWindow popup, Icon icon, Image image, string text, int delay)
 		{
 			bool de = true; 
-			if (this.TransparancySupported())
+			if (this.TransparencySupported())
 			{
 				popup.Animate = this.animate;
 			}
@@ -262,7 +262,7 @@ namespace ZendeTro.DesktopPopup
 			popup.TextLink.LinkColor = this.foreColor;
 			popup.TextLink.ActiveLinkColor = this.foreColor;
 			popup.TextLink.Text = text;	
-			if (this.TransparancySupported())
+			if (this.TransparencySupported())
 			{
 				popup.Shadow = this.shadow;
 			}
