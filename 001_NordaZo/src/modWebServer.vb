@@ -503,7 +503,7 @@ DefaultExit:
                     If NordaZoDataset.Tables("Columns").Rows(i)("Name") = "Item" Then
                         Outfile.WriteLine("<font face=""Arial"" size=""2""><a target=""_blank"" href=""http://cgi." & GetServer("") & "/ws/eBayISAPI.dll?ViewItem&item=" & HttpUtility.HtmlEncode(TableField(i, LastRow)) & """>" & HttpUtility.HtmlEncode(TableField(i, LastRow)) & "</a></font></td>")
                     Else
-                        Outfile.WriteLine("<font face=""Arial"" size=""2"">" & IIf(i = 0, TableField(i, LastRow), HttpUtility.HtmlEncode(TableField(i, LastRow))) & "</font></td>")
+                        Outfile.WriteLine("<font face=""Arial"" size=""2"">" & If(i = 0, TableField(i, LastRow), HttpUtility.HtmlEncode(TableField(i, LastRow))) & "</font></td>")
                     End If
                 Next
 
