@@ -136,17 +136,14 @@ Partial Public Class frmSettings
             Comment = NordaZoDataset.Tables("Blacklist").Rows(DataRowPosition).Item("Reason")
             UserID = InputBox("Please enter the eBay userid to be blacklisted", "Modify", UserID)
 
+            ' A blank user id, which is also what Cancel returns, leaves the entry untouched,
+            ' because nothing has been deleted yet at this point.
             If UserID <> "" Then
                 Dim ExistingPosition As Integer = SeekRecord("Blacklist", "UserID", UserID)
                 If ExistingPosition > -1 AndAlso ExistingPosition <> DataRowPosition Then
                     MsgBox("That eBay account is already in your list.", , "Modify")
                     Exit Sub
                 End If
-            End If
-
-            ' A blank user id, which is also what Cancel returns, leaves the entry untouched,
-            ' because nothing has been deleted yet at this point.
-            If UserID <> "" Then
                 Comment = InputBox("Please enter the reason for the blacklisting (optional)", "Modify", Comment)
                 NordaZoDataset.Tables("Blacklist").Rows(DataRowPosition).Delete()
                 ' The selection has not changed since the lookup, so the selected index still
