@@ -116,7 +116,6 @@ Public Class ThreadedClient
                     numberOfBytesRead = oStream.Read(ByteArray, 0, ByteArray.Length)
                     NWStream.Write(ByteArray, 0, numberOfBytesRead)
                     TotalBytesRead += numberOfBytesRead
-                    NWStream.Flush()
                 End While
 
                 NWStream.Flush()
