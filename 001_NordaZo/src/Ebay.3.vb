@@ -119,7 +119,17 @@ Partial Module Ebay
                 Exit Function
             End If
             If bFeedbackIDFound = False Then 'This is a transaction ID
-                sHTMLCode = OpenURL("https://feedback.ebay.com/ws1/eBayISAPI.dll?MfcISAPICommand=LeaveMultipleFeedback&userid=" & sSeller & "&pass=" & sPassword & "&ouser0=" & fbUserID & "&which0=" & fbType & "&comment0=" & sEncodedComment & "&i0=" & fbItemNumber & "&transactid0=" & sFeedbackIDFound & "&confirm0=0", sSeller)
+                ' Posted as a form, so the password stays out of the URL (and each field is encoded).
+                Dim req As New Chilkat.HttpRequest
+                req.AddParam("userid", sSeller)
+                req.AddParam("pass", sPassword)
+                req.AddParam("ouser0", fbUserID)
+                req.AddParam("which0", fbType)
+                req.AddParam("comment0", fbComment)
+                req.AddParam("i0", fbItemNumber)
+                req.AddParam("transactid0", sFeedbackIDFound)
+                req.AddParam("confirm0", "0")
+                sHTMLCode = PostURL("https://feedback.ebay.com/ws1/eBayISAPI.dll?MfcISAPICommand=LeaveMultipleFeedback", req, sSeller)
             Else 'This is a feedback ID
                 If (PostDSR And (Not IDIsSeller)) Then '<-- no, not that kind of and... ugh
                     sHTMLCode = OpenURL("http://feedback.ebay.com/ws/eBayISAPI.dll?MfcISAPICommand=LeaveFeedback2&page=1&is_multitransaction=true&rp=0&overallRatingId0=" & fbType & "&itemId0=" & fbItemNumber & "&toUserName0=" & fbUserID & "&transactionid0=" & sFeedbackIDFound & "&comment0=" & sEncodedComment & "&ItemAsDescribedId0=0&CommResponsivenessId0=5&ShippingTimeId0=5&ShippingHandlingChargesId0=5&submit_save=" & URLEncode("Leave Feedback"), sSeller)

@@ -225,6 +225,7 @@ Module EbayStandIn
                     Return Html(FeedbackForm(user, q("lookup_id"), q("page")))
                 End If
                 If cmd = "LeaveMultipleFeedback" Then
+                    If method = "POST" Then q = HttpUtility.ParseQueryString(body)
                     If user = "" OrElse Not Same(q("userid"), user) OrElse FindAccount(user).Password <> q("pass") Then Return Html(SignInPage(""))
                     Return Html(LeaveFeedback(user, q("ouser0"), q("i0"), q("transactid0"), q("which0")))
                 End If

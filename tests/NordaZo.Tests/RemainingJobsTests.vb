@@ -16,7 +16,8 @@ Public Class RemainingJobsTests
         fx.Reset()
     End Sub
 
-    ' restbuyer won three of restseller's items, and restseller has two more on sale.
+    ' restbuyer won three of restseller's items, and restseller has two more on sale. restbuyer's password holds a "+",
+    ' which a form sends encoded.
     Private Shared Function Store(Optional ByVal Feedback As String = "10") As String
         Dim items As String = ""
         For Each n As String In {"1", "2", "3"}
@@ -25,7 +26,7 @@ Public Class RemainingJobsTests
         Next
         items &= "<item number=""150000000011"" title=""Jar 11"" seller=""restseller"" start=""3.00"" end=""7200"" />" &
                  "<item number=""150000000012"" title=""Jar 12"" seller=""restseller"" start=""3.00"" end=""7200"" />"
-        File.WriteAllText(Base & "rest-store.xml", "<store><account user=""restbuyer"" password=""restpass"" feedback=""" & Feedback & """ />" &
+        File.WriteAllText(Base & "rest-store.xml", "<store><account user=""restbuyer"" password=""rest+pass"" feedback=""" & Feedback & """ />" &
                           "<account user=""restseller"" password=""sellpass"" email=""restseller@example.com"" />" & items & "</store>")
         Return Base & "rest-store.xml"
     End Function
@@ -33,7 +34,7 @@ Public Class RemainingJobsTests
     ' restbuyer as one of the program's accounts, kept as Options keeps an added one.
     Private Sub Account()
         fx.Run(Sub()
-                   If SeekRecord("Users", "UserID", "restbuyer") = -1 Then NordaZoDataset.Tables("Users").Rows.Add("restbuyer", Cipher.Encrypt("restpass"), "", False, "", "")
+                   If SeekRecord("Users", "UserID", "restbuyer") = -1 Then NordaZoDataset.Tables("Users").Rows.Add("restbuyer", Cipher.Encrypt("rest+pass"), "", False, "", "")
                End Sub)
     End Sub
 
