@@ -1772,6 +1772,7 @@ Module modNordaZo
                 tFeedback = OpenURL("http://feedback.ebay.com/ws/eBayISAPI.dll?ViewFeedback&userid=" & NordaZoDataset.Tables("Users").Rows(tRow)("UserID") & "&ssPageName=STRK:ME:UFS", "")
 
                 tFinalResults2 = ""
+                tThis = "" : tPositive = "" : tNegative = ""
 
                 ' The total score is the text after the "(" that follows "mbg-l", up to the next
                 ' "<".

@@ -187,14 +187,21 @@ Public Class RemainingJobsTests
     Public Sub FeedbackCheckLogsTheCountsReceivedSinceTheLastCheck()
         Account()
         fx.Run(Sub() NordaZoDataset.Tables("Users").Rows(SeekRecord("Users", "UserID", "restbuyer"))("PositiveFeedback") = "")
-        For Each score As String In {"10", "12/1"}
-            Dim standIn As Process = StartEbay(Store(score))
-            Try
-                fx.Run(Sub() fMain.CheckForNewFeedbackToolStripMenuItem.PerformClick())
-            Finally
-                standIn.Kill()
-            End Try
-        Next
+        ' An account after it that eBay doesn't know: its page has no counts, and restbuyer's are not kept for it.
+        fx.Run(Sub() NordaZoDataset.Tables("Users").Rows.Add("gonebuyer", Cipher.Encrypt("gonepass"), "", False, "", ""))
+        Try
+            For Each score As String In {"10", "12/1"}
+                Dim standIn As Process = StartEbay(Store(score))
+                Try
+                    fx.Run(Sub() fMain.CheckForNewFeedbackToolStripMenuItem.PerformClick())
+                Finally
+                    standIn.Kill()
+                End Try
+            Next
+        Finally
+            fx.Run(Sub() NordaZoDataset.Tables("Users").Rows.RemoveAt(SeekRecord("Users", "UserID", "gonebuyer")))
+        End Try
+        Assert.DoesNotContain("""gonebuyer"" has received", fx.LogText())
         Assert.Contains("""restbuyer"" has received 2 positive feedback comments and 1 negative feedback comment, for a total score of 11.", fx.LogText())
     End Sub
 
