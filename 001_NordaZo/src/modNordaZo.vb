@@ -1366,13 +1366,13 @@ Module modNordaZo
                 If TabName = "" Or (Trim(NordaZoDataset.Tables("Auctions").Rows(X)("Tab")) = TabName And TabName <> "") Then
 
                     tStreamWriter.Write(""""c & NordaZoDataset.Tables("Auctions").Rows(X)("ItemNumber") & """"c)
-                    tStreamWriter.Write(",""" & NordaZoDataset.Tables("Auctions").Rows(X)("Title") & """")
+                    tStreamWriter.Write(",""" & NordaZoDataset.Tables("Auctions").Rows(X)("Title").ToString.Replace("""", """""") & """")
                     tStreamWriter.Write(",""" & NordaZoDataset.Tables("Auctions").Rows(X)("Closes") & """")
                     tStreamWriter.Write(",""" & NordaZoDataset.Tables("Auctions").Rows(X)("Seller") & """")
                     tStreamWriter.Write(",""" & NordaZoDataset.Tables("Auctions").Rows(X)("MinimumBid") & """")
                     tStreamWriter.Write(",""" & NordaZoDataset.Tables("Auctions").Rows(X)("NumberOfBids") & """")
                     tStreamWriter.Write(",""" & NordaZoDataset.Tables("Auctions").Rows(X)("HighBidder") & """")
-                    tStreamWriter.Write(",""" & NordaZoDataset.Tables("Auctions").Rows(X)("Notes") & """")
+                    tStreamWriter.Write(",""" & NordaZoDataset.Tables("Auctions").Rows(X)("Notes").ToString.Replace("""", """""") & """")
                     tStreamWriter.Write(",""" & NordaZoDataset.Tables("Auctions").Rows(X)("BuyItNowPrice") & """")
                     tStreamWriter.Write(",""" & NordaZoDataset.Tables("Auctions").Rows(X)("Quantity") & """")
                     tStreamWriter.Write(",""" & NordaZoDataset.Tables("Auctions").Rows(X)("Shipping") & """")

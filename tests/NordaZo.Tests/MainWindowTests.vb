@@ -206,6 +206,7 @@ Public Class MainWindowTests
                   Fresh()
                   Seed("130000000009")
                   Row("130000000009")("MyBidAmount") = "9.50"
+                  Row("130000000009")("Notes") = "12"" tall, ""as new"""
                   File.Delete(Base & "export.csv")
                   Dim tTimer As Timer = AnswerFileDialog(Base & "export.csv")
                   Try
@@ -219,6 +220,7 @@ Public Class MainWindowTests
                   Assert.Equal({"130000000009"}, Listed())
                   Assert.Equal("Vase 130000000009", Row("130000000009")("Title"))
                   Assert.Equal("9.50", Row("130000000009")("MyBidAmount"))
+                  Assert.Equal("12"" tall, ""as new""", Row("130000000009")("Notes"))
               End Sub)
     End Sub
 
