@@ -54,7 +54,8 @@ Public Class ProgramFixture
                                                 If f.Visible Then f.Close()
                                             End If
                                         Next
-                                        If evaluated AndAlso Not Globals.Loading AndAlso main.Visible Then
+                                        ' The start ends with the first update check (news, updates), which turns on the auction timer.
+                                        If evaluated AndAlso Not Globals.Loading AndAlso main.Visible AndAlso main.tmrUpdateCheck.Enabled AndAlso main.tmrCheckAuctions.Enabled AndAlso Not BusyFlag Then
                                             answer.Stop()
                                             started.Set()
                                         End If
@@ -71,16 +72,19 @@ Public Class ProgramFixture
 
     ''' <summary>
     ''' Puts the running program's data back as a test found it after the start: no auctions, not
-    ''' busy, no confirmations.
+    ''' busy, no confirmations. Not while the call has reached the program's thread in a DoEvents of
+    ''' CheckAuctions, which would then go on over rows that are gone: it is tried again.
     ''' </summary>
     Public Sub Reset()
-        Run(Sub()
-                NordaZoDataset.Tables("Auctions").Rows.Clear()
-                NordaZoDataset.Tables("Settings").Rows(0)("PromptMode") = False
-                BusyFlag = False
-                UpdatingAuctions = False
-                LoadGrid()
-            End Sub)
+        WaitFor(Function()
+                    If New Diagnostics.StackTrace().GetFrames().Any(Function(f) f.GetMethod().Name = "CheckAuctions") Then Return False
+                    NordaZoDataset.Tables("Auctions").Rows.Clear()
+                    NordaZoDataset.Tables("Settings").Rows(0)("PromptMode") = False
+                    BusyFlag = False
+                    UpdatingAuctions = False
+                    LoadGrid()
+                    Return True
+                End Function, Idle:=False)
     End Sub
 
     ''' <summary>Runs work on the program's UI thread and waits for it.</summary>
