@@ -94,6 +94,7 @@ Public Class DialogTests
         Dim tAuction As Ebay.structAuction
         tAuction.Valid = True : tAuction.ItemNumber = "120000000002" : tAuction.Title = "Vase"
         tAuction.Seller = "potter" : tAuction.HighBidder = "" : tAuction.DutchBidders = "" : tAuction.Closes = Now.AddDays(2)
+        tAuction.CurrentBid = "US $5.00"
         Assert.True(fx.Run(Function() AddAuction(tAuction.ItemNumber, "", False, tAuction)))
         Dim tDone As ManualResetEvent = Start(Sub() fMain.AddAnAuctionToolStripMenuItem.PerformClick())
         Dim tBox As cAddAuction = fx.WaitForForm(Of cAddAuction)()
