@@ -41,4 +41,6 @@ for c in tests/NordaZo.Tests/*Tests.vb; do
   run tests/NordaZo.Tests/bin/Debug/net48 NordaZo.Tests.dll "results-$c.xml" -class "NordaZo.Tests.$c"
 done
 echo "tests: $passed passed, $failed failed"
+# The failed tests by name, last, where a short tail of the output still shows them.
+grep -ho '<test name="[^"]*"[^>]*result="Fail"' tests/*/bin/Debug/net48/results*.xml | cut -d'"' -f2 | sed 's/^/failed: /'
 [ "$rc" = 0 ] && [ "$failed" = 0 ] && [ "$passed" -gt 0 ]
